@@ -1,0 +1,126 @@
+Imports BackupIx
+Imports BackupRestore
+Imports InputValidation
+Imports LibraryIx
+Imports StringHelpers
+
+Namespace BackupRestore2
+Partial Module BackupHelpers
+
+    Public Sub PurgeSelectedFile(ByVal computerName As String)
+        If RestoreForm.FileListView.SelectedItems.Count = 0 Then
+            MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAZgBpAGMAaABpAGUAcgA="), MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        RestoreForm.Cursor = Cursors.WaitCursor
+        SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIABwAHUAcgBnAGUALgAuAC4A"))
+
+        Dim backupDirectory As String = ""
+        Dim nodeComputerName As String = ""
+        Dim filename As String = ""
+        Dim fileStatus As String = ""
+        Dim storageDirectory As Int64, backupId As Int64
+        Dim rc As Boolean
+
+        If TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, nodeComputerName) = False Then
+            Exit Sub
+        End If
+
+        Dim question As String = StringDecoder.DecodeBase64Unicode("QwBvAG0AYgBpAGUAbgAgAGQAZQAgAHYAZQByAHMAaQBvAG4AcwAgAHYAbwB1AGwAZQB6AC0AdgBvAHUAcwAgAGcAYQByAGQAZQByACAAcwB1AHIAIABsAGUAIABzAGUAcgB2AGUAdQByACAALQAgADEAIAB2AGUAcgBzAGkAbwBuACAAbQBpAG4AaQBtAHUAbQAgAC0AIABwAG8AdQByACAAbABlACAAZgBpAGMAaABpAGUAcgAgAA==") & filename & StringDecoder.DecodeBase64Unicode("IAA/AA==")
+        ' The prompt's answer comes back as a Double and is rounded to an integer just below. The
+        ' upper value passed in comes from an application setting.
+        Dim result As Double = InputValidator.PromptForIntegerInRange(question, StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAA=="), 3, 1, CDbl(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("TQBhAHgATgB1AG0AYgBlAHIATwBmAFYAZQByAHMAaQBvAG4AcwA="))))
+
+        ' On arrondi
+        Dim maxNumberOfVersions As Integer = CInt(Math.Round(result))
+
+        For Each item As ListViewItem In RestoreForm.FileListView.SelectedItems
+            rc = ReadFileItemFields(item, backupId, filename, fileStatus)
+
+            If rc = False Then
+                ' One unreadable item ends the loop; items before it have already been purged on
+                ' the server.
+                Exit Sub
+            End If
+
+            ' Items whose status equals this fixed marker are skipped, as is everything when the
+            ' rounded count is 0 or less.
+            If fileStatus <> StringDecoder.DecodeBase64Unicode("UAA=") AndAlso maxNumberOfVersions > 0 Then
+                Dim userId As String = UserInfos.GetLocalUsername()
+                Dim userPassword As String = UserInfos.GetLocalPassword()
+                Dim passphrase As String = UserInfos.GetComputerNamePassphrase(computerName)
+                Dim byteFilename As Byte() = Utilities.string2byte(filename)
+                ' The server only ever receives the filename encrypted with the passphrase for
+                ' computerName and then hex-encoded.
+                Dim encryptedFilename As Byte() = SymetricEncryption.encryptRijndaelWithPassPhrase(passphrase, byteFilename)
+                Dim encryptedFilenameHex As String = Utilities.byte2hex(encryptedFilename)
+
+                rc = WebServices.ServerPurgeFile(userId, userPassword, backupId, encryptedFilenameHex, maxNumberOfVersions)
+
+                If rc = False Then
+                    ' A failed purge only sets the status line, and the loop goes on with the next
+                    ' item.
+                    SetStatusText(StringDecoder.DecodeBase64Unicode("UAB1AHIAZwBlACAAcgDpAHUAcwBzAGkAZQA="))
+                End If
+            End If
+        Next
+
+        RestoreForm.FileListView.Refresh()
+        RestoreForm.RestoreFormProgressBar.Visible = False
+        RestoreForm.Cursor = Cursors.Arrow
+    End Sub
+
+    Public Sub RestoreSelectedComputer()
+
+        If RestoreForm.FileListView.SelectedItems.Count = 0 Then
+            MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAZgBpAGMAaABpAGUAcgA="), MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        RestoreForm.Cursor = Cursors.WaitCursor
+        SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIAByAGUAcwB0AGEAdQByAGEAdABpAG8AbgAuAC4ALgA="))
+
+        Dim backupId As Long
+        Dim storageDirectory As Long
+        Dim backupDirectory As String = ""
+        Dim computerName As String = ""
+        Dim filename As String = ""
+        Dim fileStatus As String = ""
+
+        ' Here the source computer comes from the selected tree node, not from a parameter.
+        Dim rc As Boolean = TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, computerName)
+
+        If rc = False Then
+            Exit Sub
+        End If
+
+        For Each item As ListViewItem In RestoreForm.FileListView.SelectedItems
+
+            rc = ReadFileItemFields(item, backupId, filename, fileStatus)
+
+            If rc = False Then
+                Exit Sub
+            End If
+
+            ' The restore goes from the node's computer to whichever computer is chosen in the
+            ' combo box.
+            rc = RestoreOperations.StartRestore(storageDirectory, backupDirectory, computerName, backupId, filename, RestoreForm.ComputerNameComboBox.SelectedItem.ToString())
+
+            If rc = True Then
+                ' Each item overwrites the status line, so only the last item's outcome stays
+                ' visible.
+                SetStatusText(StringDecoder.DecodeBase64Unicode("UgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIAByAOkAdQBzAHMAaQBlAA=="))
+            Else
+                SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4A"))
+            End If
+        Next
+
+        RestoreForm.FileListView.Refresh()
+        RestoreForm.RestoreFormProgressBar.Visible = False
+        RestoreForm.Cursor = Cursors.Arrow
+
+    End Sub
+
+End Module
+End Namespace

@@ -1,0 +1,82 @@
+Option Explicit On 
+
+Public Class ComputerListManager
+
+
+#Region "Private Constants"
+
+
+    Private Const FIELD_SEPARATOR As String = ";"
+    Private Const LINE_SEPARATOR As String = "#"
+
+
+#End Region 'Private Constants
+
+
+#Region "Public Methods"
+
+    Public Function GetComputerPassphrase(ByVal computerName As String) As String
+        Dim computerLines As String()
+        Dim computerList As String
+        Dim fields As String()
+        Dim line As String
+        Try
+            computerList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
+            If computerList Is Nothing Then
+                Return ""
+            End If
+            fields = computerList.Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In fields
+                If line.Length > 0 Then
+                    computerLines = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    If computerLines(0) = computerName Then
+                        Return computerLines(1)
+                    End If
+                End If
+            Next
+            Return ""
+        Catch exceptionError As Exception
+            Utilities.Log(Utilities.CDecode("RABFAEIAVQBHAA=="), Utilities.CDecode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAbABlAGMAdAB1AHIAZQAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAbwByAGQAaQBuAGEAdABlAHUAcgBzAA=="))
+            Return ""
+        End Try
+    End Function
+
+
+    Public Function SetComputerPassphrase(ByVal computerName As String, ByVal passphrase As String) As Boolean
+        Dim computerLines As String()
+        Dim computerList As String
+        Dim computerFound As Boolean
+        Dim storedList As String
+        Dim fields As String()
+        Dim line As String
+        storedList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
+        computerFound = False
+        computerList = ""
+        If storedList IsNot Nothing Then
+            fields = storedList.Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In fields
+                If line.Length > 0 Then
+                    computerLines = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    If computerLines(0) = computerName Then
+                        computerFound = True
+                        computerList = computerList & computerLines(0) & FIELD_SEPARATOR & passphrase & LINE_SEPARATOR
+                    Else
+                        computerList = computerList & line & LINE_SEPARATOR
+                    End If
+                End If
+            Next
+        End If
+        If Not computerFound Then
+            computerList = computerList & computerName & FIELD_SEPARATOR & passphrase & LINE_SEPARATOR
+        End If
+        If computerList.Length > 0 Then
+            computerList = computerList.Substring(0, computerList.Length - 1)
+        End If
+        Return SettingManager.SetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"), SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(computerList)))
+    End Function
+
+
+#End Region 'Public Methods
+
+
+End Class

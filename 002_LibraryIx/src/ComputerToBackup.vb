@@ -1,0 +1,4 @@
+Public Structure ComputerToBackup
+    Public computerName As String
+    Public passphrase As String
+End Structure

@@ -1,0 +1,76 @@
+Option Explicit On 
+
+Imports System.Collections.ObjectModel
+
+Public Class DirectoryListManager
+
+#Region "Private Constants"
+
+
+    Private Const FIELD_SEPARATOR As String = ";"
+    Private Const LINE_SEPARATOR As String = "#"
+
+#End Region 'Private Constants
+
+
+#Region "Public Methods"
+
+
+    Public Function GetDirectoryList() As Collection(Of DirectoryToBackup)
+        Dim directoryLines As String()
+        Dim fields As String()
+        Dim line As String
+        Dim directory As DirectoryToBackup
+        Dim directoryCollection As Collection(Of DirectoryToBackup)
+        Try
+            directoryCollection = New Collection(Of DirectoryToBackup)
+            fields = SettingManager.GetApplicationSetting(Utilities.CDecode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA=")).Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In fields
+                If line.Length > 0 Then
+                    directoryLines = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    directory = New DirectoryToBackup
+                    directory.directoryName = directoryLines(0)
+                    directory.includeSubDirectories = CBool(directoryLines(1))
+                    directory.versions = CInt(directoryLines(2))
+                    directory.encryption = CBool(directoryLines(3))
+                    directoryCollection.Add(directory)
+                End If
+            Next
+            Return directoryCollection
+        Catch exceptionError As Exception
+            Utilities.Log(Utilities.CDecode("RABFAEIAVQBHAA=="), Utilities.CDecode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGwAaQByAGUAIABsAGEAIABsAGkAcwB0AGUAIABkAGUAcwAgAHIA6QBwAGUAcgB0AG8AaQByAGUAcwAgAOAAIABzAGEAdQB2AGUAZwBhAHIAZABlAHIA"))
+            Return Nothing
+        End Try
+    End Function
+
+
+    Public Sub SaveDirectoryList(ByVal directoryCollection As Collection(Of DirectoryToBackup))
+        Dim directory As DirectoryToBackup
+        Dim directoryLine As String
+        Dim directoryList As String
+        directoryList = ""
+        For Each directory In directoryCollection
+            directoryLine = directory.directoryName & FIELD_SEPARATOR & _
+            CStr(directory.includeSubDirectories) & FIELD_SEPARATOR & _
+            CStr(directory.versions) & FIELD_SEPARATOR & _
+            CStr(directory.encryption) & FIELD_SEPARATOR
+            directoryList = directoryList & directoryLine & LINE_SEPARATOR
+        Next
+        If directoryList.Length > 0 Then
+            directoryList = directoryList.Substring(0, directoryList.Length - 1)
+        End If
+        SettingManager.SetApplicationSetting(Utilities.CDecode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA="), directoryList)
+        Return
+    End Sub
+
+    Public Function CountDirectories() As Integer
+        Dim directories As Collection(Of DirectoryToBackup)
+        directories = Me.GetDirectoryList()
+        Return directories.Count
+    End Function
+
+
+#End Region 'Public Methods
+
+
+End Class

@@ -1,0 +1,181 @@
+Imports LibraryIx.Utilities
+Imports LibraryIx.WebServices
+Imports LibraryIx.SymetricEncryption
+Imports LibraryIx.UserInfos
+Imports System.IO
+Imports System.security.cryptography
+
+Public Class RestoreEngine
+
+
+    Public fileDir As String = ""
+    Public fileName As String = ""
+
+    Public serverVersionId As Long = 0
+    Public fileVersionHash As String = ""
+    Public numberOfBlocks As Integer = 0
+
+    Public compression As String = ""
+
+#Region "gui events"
+    Event RestoreProgress(ByVal fileName As String, ByVal blockNumber As Integer)
+#End Region
+
+    ''' <summary>
+    ''' !!!!!
+    ''' Warning : You must use only computerName as user in this function
+    ''' 'cause files are encrypted with this name as password. Otherwise, you WILL NOT be able to decrypt it.
+    ''' </summary>
+    Public Function RestoreFile(ByVal computerName As String)
+        Try
+
+            If Me.fileDir = "" Or _
+                Me.fileName = "" Or _
+                Me.serverVersionId = 0 Or _
+                Me.fileVersionHash = "" Or _
+                Me.numberOfBlocks = 0 Or _
+                Me.compression = "" Then
+                Return False
+            End If
+
+            Return Me.RestoreFile_(computerName)
+
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+    Private Function RestoreFile_(ByVal computerName As String) As Boolean
+        Try
+
+
+            Dim tmpFilePath As String = SettingManager.GetApplicationSetting(b.AAVRFaEya.AFSf63NaNnwaV("VABlAG0AcABvAHIAYQByAHkARABpAHIA")) & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("LgBnAHoA")
+
+            Dim fs As IO.FileStream
+            fs = New FileStream(tmpFilePath, FileMode.Create, FileAccess.Write, FileShare.Read)
+            If Err.Number > 0 Then
+                Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
+                Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGMAcgDpAGUAcgAgAGwAZQAgAGYAaQBjAGgAaQBlAHIAIAA6ACAA") & tmpFilePath
+                Utilities.Log(msg, msg2)
+                Return False
+            End If
+
+
+            Dim bw As BinaryWriter = New BinaryWriter(fs)
+
+            Dim block As LibraryIx.webservice.ServerBlockReceive.Block = Nothing
+
+            For i As Integer = 1 To Me.numberOfBlocks
+
+                Utilities.Log(b.AAVRFaEya.AFSf63NaNnwaV("RABFAEIAVQBHAA=="), b.AAVRFaEya.AFSf63NaNnwaV("UgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjAGsAIAA6ACAA") & i)
+
+
+                For kk As Integer = 1 To 3
+                    block = Nothing
+
+                    block = WebServices.ServerBlockReceive(UserInfos.GetLocalUsername, UserInfos.GetLocalPassword, Me.serverVersionId, Me.fileVersionHash, i)
+
+                    If block Is Nothing Then
+
+                    Else
+                        Exit For
+
+                    End If
+
+                Next
+
+                If block Is Nothing Then
+                    Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
+                    Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjACAAOgAgAA==") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
+                    Utilities.Log(msg, msg2)
+                    Return False
+                End If
+
+                Dim encryption As String = block.encryption
+
+                If encryption = b.AAVRFaEya.AFSf63NaNnwaV("UgBJAEoATgBEAA==") Then
+                    'ok on decrypt 
+                    Dim key As String = UserInfos.GetComputerNamePassphrase(computerName)
+
+                    Dim data As Byte() = System.Convert.FromBase64String(block.data)
+
+                    Dim crypted As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(key, data)
+                    If crypted Is Nothing Then
+                        Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
+                        Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAZADpAGMAcgB5AHAAdABhAGcAZQAgADoAIAA=") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
+                        Utilities.Log(msg, msg2)
+                        Return False
+                    End If
+
+                    bw.Write(crypted)
+                Else
+                    bw.Write(block.data)
+                End If
+
+                RaiseEvent RestoreProgress(Me.fileName, i)
+
+            Next
+
+            bw.Close()
+            fs.Close()
+
+
+            'déplacer le fichier a la bonne place - remplacer l'ancien fichier
+
+            Dim originalFileFullPath As String = Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName
+
+            If Me.compression = b.AAVRFaEya.AFSf63NaNnwaV("RwBaAEkAUAA=") Then
+
+                If Utilities.DecompressFile(tmpFilePath, originalFileFullPath) = False Then
+                    Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
+                    Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("TABlACAAZgBpAGMAaABpAGUAcgAgAG4AJwBhACAAcABhAHMAIABwAHUAIADqAHQAcgBlACAAZADpAGMAbwBtAHAAcgBlAHMAcwDpAC4A")
+                    Utilities.Log(msg, msg2)
+                    Return False
+                End If
+                IO.File.Delete(tmpFilePath)
+
+            Else
+
+                IO.File.Move(tmpFilePath, originalFileFullPath)
+
+            End If
+
+            Dim finalFileFullPath As String = originalFileFullPath
+
+            fs = New FileStream(finalFileFullPath, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim md5Provider As New MD5CryptoServiceProvider()
+            Dim FileHash As Byte() = md5Provider.ComputeHash(fs)
+            fs.Close()
+
+            Dim checkSum As String = Utilities.byte2hex(FileHash).ToUpper
+
+            Dim hash As String = Me.fileVersionHash
+            Dim data2 As Byte() = System.Convert.FromBase64String(hash)
+            Dim receivedCheckSum As String = Utilities.byte2string(data2).ToUpper
+
+            If checkSum <> receivedCheckSum Then
+
+
+                IO.File.Delete(finalFileFullPath)
+
+
+                Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
+                Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("TABhACAAcwBpAGcAbgBhAHQAdQByAGUAIABkAHUAIABmAGkAYwBoAGkAZQByACAAbgBlACAAYwBvAHIAcgBlAHMAcABvAG4AZAAgAHAAYQBzAC4AIABFAHMAcwBhAHkAZQB6ACAA4AAgAG4AbwB1AHYAZQBhAHUAIABkAGUAIABsAGUAIAByAGUAcwB0AGEAdQByAGUAcgAuAA==")
+                Utilities.Log(msg, msg2)
+                Return False
+
+            Else
+
+                Dim msg = b.AAVRFaEya.AFSf63NaNnwaV("SQBOAEYATwA=")
+                Dim msg2 = b.AAVRFaEya.AFSf63NaNnwaV("UgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAZgBpAGMAaABpAGUAcgAgAGUAZgBmAGUAYwB0AHUA6QBlACAAOgAgAA==") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName
+                Utilities.Log(msg, msg2)
+
+            End If
+
+            Return True
+
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+End Class
