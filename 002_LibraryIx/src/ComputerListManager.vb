@@ -21,7 +21,7 @@ Public Class ComputerListManager
         Dim fields As String()
         Dim line As String
         Try
-            computerList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
+            computerList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
             If computerList Is Nothing Then
                 Return ""
             End If
@@ -36,7 +36,7 @@ Public Class ComputerListManager
             Next
             Return ""
         Catch exceptionError As Exception
-            Utilities.Log(Utilities.CDecode("RABFAEIAVQBHAA=="), Utilities.CDecode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAbABlAGMAdAB1AHIAZQAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAbwByAGQAaQBuAGEAdABlAHUAcgBzAA=="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAbABlAGMAdAB1AHIAZQAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAbwByAGQAaQBuAGEAdABlAHUAcgBzAA=="))
             Return ""
         End Try
     End Function
@@ -49,7 +49,7 @@ Public Class ComputerListManager
         Dim storedList As String
         Dim fields As String()
         Dim line As String
-        storedList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
+        storedList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
         computerFound = False
         computerList = ""
         If storedList IsNot Nothing Then
@@ -72,7 +72,7 @@ Public Class ComputerListManager
         If computerList.Length > 0 Then
             computerList = computerList.Substring(0, computerList.Length - 1)
         End If
-        Return SettingManager.SetApplicationSetting(Utilities.CDecode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"), SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(computerList)))
+        Return SettingManager.SetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"), SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(computerList)))
     End Function
 
 

@@ -24,7 +24,7 @@ Public Class DirectoryListManager
         Dim directoryCollection As Collection(Of DirectoryToBackup)
         Try
             directoryCollection = New Collection(Of DirectoryToBackup)
-            fields = SettingManager.GetApplicationSetting(Utilities.CDecode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA=")).Split(LINE_SEPARATOR.ToCharArray)
+            fields = SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA=")).Split(LINE_SEPARATOR.ToCharArray)
             For Each line In fields
                 If line.Length > 0 Then
                     directoryLines = line.Split(FIELD_SEPARATOR.ToCharArray)
@@ -38,7 +38,7 @@ Public Class DirectoryListManager
             Next
             Return directoryCollection
         Catch exceptionError As Exception
-            Utilities.Log(Utilities.CDecode("RABFAEIAVQBHAA=="), Utilities.CDecode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGwAaQByAGUAIABsAGEAIABsAGkAcwB0AGUAIABkAGUAcwAgAHIA6QBwAGUAcgB0AG8AaQByAGUAcwAgAOAAIABzAGEAdQB2AGUAZwBhAHIAZABlAHIA"))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGwAaQByAGUAIABsAGEAIABsAGkAcwB0AGUAIABkAGUAcwAgAHIA6QBwAGUAcgB0AG8AaQByAGUAcwAgAOAAIABzAGEAdQB2AGUAZwBhAHIAZABlAHIA"))
             Return Nothing
         End Try
     End Function
@@ -59,7 +59,7 @@ Public Class DirectoryListManager
         If directoryList.Length > 0 Then
             directoryList = directoryList.Substring(0, directoryList.Length - 1)
         End If
-        SettingManager.SetApplicationSetting(Utilities.CDecode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA="), directoryList)
+        SettingManager.SetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA="), directoryList)
         Return
     End Sub
 

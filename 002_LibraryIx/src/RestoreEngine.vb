@@ -48,13 +48,13 @@ Public Class RestoreEngine
         Try
 
 
-            Dim tmpFilePath As String = SettingManager.GetApplicationSetting(b.AAVRFaEya.AFSf63NaNnwaV("VABlAG0AcABvAHIAYQByAHkARABpAHIA")) & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("LgBnAHoA")
+            Dim tmpFilePath As String = SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("VABlAG0AcABvAHIAYQByAHkARABpAHIA")) & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("LgBnAHoA")
 
             Dim fs As IO.FileStream
             fs = New FileStream(tmpFilePath, FileMode.Create, FileAccess.Write, FileShare.Read)
             If Err.Number > 0 Then
-                Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
-                Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGMAcgDpAGUAcgAgAGwAZQAgAGYAaQBjAGgAaQBlAHIAIAA6ACAA") & tmpFilePath
+                Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
+                Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGMAcgDpAGUAcgAgAGwAZQAgAGYAaQBjAGgAaQBlAHIAIAA6ACAA") & tmpFilePath
                 Utilities.Log(msg, msg2)
                 Return False
             End If
@@ -66,7 +66,7 @@ Public Class RestoreEngine
 
             For i As Integer = 1 To Me.numberOfBlocks
 
-                Utilities.Log(b.AAVRFaEya.AFSf63NaNnwaV("RABFAEIAVQBHAA=="), b.AAVRFaEya.AFSf63NaNnwaV("UgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjAGsAIAA6ACAA") & i)
+                Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("UgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjAGsAIAA6ACAA") & i)
 
 
                 For kk As Integer = 1 To 3
@@ -84,15 +84,15 @@ Public Class RestoreEngine
                 Next
 
                 If block Is Nothing Then
-                    Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
-                    Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjACAAOgAgAA==") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
+                    Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
+                    Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjACAAOgAgAA==") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
                     Utilities.Log(msg, msg2)
                     Return False
                 End If
 
                 Dim encryption As String = block.encryption
 
-                If encryption = b.AAVRFaEya.AFSf63NaNnwaV("UgBJAEoATgBEAA==") Then
+                If encryption = StringHelpers.StringDecoder.DecodeBase64Unicode("UgBJAEoATgBEAA==") Then
                     'ok on decrypt 
                     Dim key As String = UserInfos.GetComputerNamePassphrase(computerName)
 
@@ -100,15 +100,15 @@ Public Class RestoreEngine
 
                     Dim crypted As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(key, data)
                     If crypted Is Nothing Then
-                        Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
-                        Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAZADpAGMAcgB5AHAAdABhAGcAZQAgADoAIAA=") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName & b.AAVRFaEya.AFSf63NaNnwaV("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
+                        Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
+                        Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAZADpAGMAcgB5AHAAdABhAGcAZQAgADoAIAA=") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
                         Utilities.Log(msg, msg2)
                         Return False
                     End If
 
                     bw.Write(crypted)
                 Else
-                    bw.Write(block.data)
+                    bw.Write(System.Convert.FromBase64String(block.data))
                 End If
 
                 RaiseEvent RestoreProgress(Me.fileName, i)
@@ -121,13 +121,13 @@ Public Class RestoreEngine
 
             'déplacer le fichier a la bonne place - remplacer l'ancien fichier
 
-            Dim originalFileFullPath As String = Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName
+            Dim originalFileFullPath As String = Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName
 
-            If Me.compression = b.AAVRFaEya.AFSf63NaNnwaV("RwBaAEkAUAA=") Then
+            If Me.compression = StringHelpers.StringDecoder.DecodeBase64Unicode("RwBaAEkAUAA=") Then
 
                 If Utilities.DecompressFile(tmpFilePath, originalFileFullPath) = False Then
-                    Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
-                    Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("TABlACAAZgBpAGMAaABpAGUAcgAgAG4AJwBhACAAcABhAHMAIABwAHUAIADqAHQAcgBlACAAZADpAGMAbwBtAHAAcgBlAHMAcwDpAC4A")
+                    Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
+                    Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("TABlACAAZgBpAGMAaABpAGUAcgAgAG4AJwBhACAAcABhAHMAIABwAHUAIADqAHQAcgBlACAAZADpAGMAbwBtAHAAcgBlAHMAcwDpAC4A")
                     Utilities.Log(msg, msg2)
                     Return False
                 End If
@@ -158,15 +158,15 @@ Public Class RestoreEngine
                 IO.File.Delete(finalFileFullPath)
 
 
-                Dim msg As String = b.AAVRFaEya.AFSf63NaNnwaV("RQBSAFIATwBSAA==")
-                Dim msg2 As String = b.AAVRFaEya.AFSf63NaNnwaV("TABhACAAcwBpAGcAbgBhAHQAdQByAGUAIABkAHUAIABmAGkAYwBoAGkAZQByACAAbgBlACAAYwBvAHIAcgBlAHMAcABvAG4AZAAgAHAAYQBzAC4AIABFAHMAcwBhAHkAZQB6ACAA4AAgAG4AbwB1AHYAZQBhAHUAIABkAGUAIABsAGUAIAByAGUAcwB0AGEAdQByAGUAcgAuAA==")
+                Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
+                Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("TABhACAAcwBpAGcAbgBhAHQAdQByAGUAIABkAHUAIABmAGkAYwBoAGkAZQByACAAbgBlACAAYwBvAHIAcgBlAHMAcABvAG4AZAAgAHAAYQBzAC4AIABFAHMAcwBhAHkAZQB6ACAA4AAgAG4AbwB1AHYAZQBhAHUAIABkAGUAIABsAGUAIAByAGUAcwB0AGEAdQByAGUAcgAuAA==")
                 Utilities.Log(msg, msg2)
                 Return False
 
             Else
 
-                Dim msg = b.AAVRFaEya.AFSf63NaNnwaV("SQBOAEYATwA=")
-                Dim msg2 = b.AAVRFaEya.AFSf63NaNnwaV("UgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAZgBpAGMAaABpAGUAcgAgAGUAZgBmAGUAYwB0AHUA6QBlACAAOgAgAA==") & Me.fileDir & b.AAVRFaEya.AFSf63NaNnwaV("XAA=") & Me.fileName
+                Dim msg = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBOAEYATwA=")
+                Dim msg2 = StringHelpers.StringDecoder.DecodeBase64Unicode("UgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAZgBpAGMAaABpAGUAcgAgAGUAZgBmAGUAYwB0AHUA6QBlACAAOgAgAA==") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName
                 Utilities.Log(msg, msg2)
 
             End If

@@ -1,4 +1,3 @@
-Imports LibraryIx.Localization.LocalTexts
 Imports LibraryIx.WebServices.ServerCheckUserReturnCode
 
 Public Class ServerInfos
@@ -22,21 +21,21 @@ Public Class ServerInfos
                     Return True
 
                 Case LibraryIx.WebServices.ServerCheckUserReturnCode.WebserviceAccessFailed
-                    message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDpAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIADgACAAaQBuAHQAZQByAG4AZQB0AA==")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDpAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIADgACAAaQBuAHQAZQByAG4AZQB0AA==")
                     Return False
 
                 Case LibraryIx.WebServices.ServerCheckUserReturnCode.ServerErrorCheckUsername
-                    message = LocalText("TgBvAG0AIABkACcAdQB0AGkAbABpAHMAYQB0AGUAdQByACAAbwB1ACAAbQBvAHQAIABkAGUAIABwAGEAcwBzAGUAIABpAG4AYwBvAHIAcgBlAGMAdAA=")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("TgBvAG0AIABkACcAdQB0AGkAbABpAHMAYQB0AGUAdQByACAAbwB1ACAAbQBvAHQAIABkAGUAIABwAGEAcwBzAGUAIABpAG4AYwBvAHIAcgBlAGMAdAA=")
                     Return False
 
                 Case Else
-                    message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA=")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA=")
                     Return False
 
             End Select
 
         Catch ex As Exception
-            message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHQAZQBzAHQAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIABhAHYAZQBjACAAbABlACAAcwBlAHIAdgBlAHUAcgA=")
+            message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHQAZQBzAHQAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIABhAHYAZQBjACAAbABlACAAcwBlAHIAdgBlAHUAcgA=")
             Return False
         End Try
     End Function
@@ -61,21 +60,21 @@ Public Class ServerInfos
                     Return True
 
                 Case LibraryIx.WebServices.ServerCheckUserReturnCode.WebserviceAccessFailed
-                    message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDpAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIADgACAAaQBuAHQAZQByAG4AZQB0AA==")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDpAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIADgACAAaQBuAHQAZQByAG4AZQB0AA==")
                     Return False
 
                 Case LibraryIx.WebServices.ServerCheckUserReturnCode.ServerErrorCheckUsername
-                    message = LocalText("TgBvAG0AIABkACcAdQB0AGkAbABpAHMAYQB0AGUAdQByACAAbwB1ACAAbQBvAHQAIABkAGUAIABwAGEAcwBzAGUAIABpAG4AYwBvAHIAcgBlAGMAdAA=")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("TgBvAG0AIABkACcAdQB0AGkAbABpAHMAYQB0AGUAdQByACAAbwB1ACAAbQBvAHQAIABkAGUAIABwAGEAcwBzAGUAIABpAG4AYwBvAHIAcgBlAGMAdAA=")
                     Return False
 
                 Case Else
-                    message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA=")
+                    message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA=")
                     Return False
 
             End Select
 
         Catch ex As Exception
-            message = LocalText("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHQAZQBzAHQAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIABhAHYAZQBjACAAbABlACAAcwBlAHIAdgBlAHUAcgA=")
+            message = StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHQAZQBzAHQAZQByACAAbABhACAAYwBvAG4AbgBlAHgAaQBvAG4AIABhAHYAZQBjACAAbABlACAAcwBlAHIAdgBlAHUAcgA=")
             Return False
         End Try
 
@@ -91,16 +90,16 @@ Public Class ServerInfos
             ' still returns True.
             Dim computerInfo As LibraryIx.webservice.ServerGetComputerInfo.ComputerInfo = LibraryIx.WebServices.ServerGetComputerInfo(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword)
             If (Not computerInfo Is Nothing) Then
-                LibraryIx.SettingManager.SetApplicationSetting(LocalText("UwBlAHIAdgBlAHIAUQB1AG8AdABhAA=="), CStr(computerInfo.quota))
-                LibraryIx.SettingManager.SetApplicationSetting(LocalText("UwBlAHIAdgBlAHIARQB4AHAAaQByAGEAdABpAG8AbgBEAGEAdABlAA=="), computerInfo.expirationDate)
-                LibraryIx.SettingManager.SetApplicationSetting(LocalText("UwBlAHIAdgBlAHIAVABvAHQAYQBsAEYAaQBsAGUAVgBvAGwAdQBtAGUA"), CStr(computerInfo.totalFileVolume))
+                LibraryIx.SettingManager.SetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAUQB1AG8AdABhAA=="), CStr(computerInfo.quota))
+                LibraryIx.SettingManager.SetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARQB4AHAAaQByAGEAdABpAG8AbgBEAGEAdABlAA=="), computerInfo.expirationDate)
+                LibraryIx.SettingManager.SetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAVABvAHQAYQBsAEYAaQBsAGUAVgBvAGwAdQBtAGUA"), CStr(computerInfo.totalFileVolume))
             End If
             ' If a write above throws, the settings already written stay changed and False is
             ' returned.
             Return True
 
         Catch ex As Exception
-            Utilities.Log(LocalText("RQBSAFIATwBSAA=="), LocalText("RwBlAHQAQwBvAG0AcAB1AHQAZQByAEkAbgBmAG8AIAA6ACAASQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHIA6QBjAHUAcADpAHIAZQByACAAbABlAHMAIABpAG4AZgBvAHIAbQBhAHQAaQBvAG4AcwAgAGQAdQAgAHMAZQByAHYAZQB1AHIA"))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RwBlAHQAQwBvAG0AcAB1AHQAZQByAEkAbgBmAG8AIAA6ACAASQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHIA6QBjAHUAcADpAHIAZQByACAAbABlAHMAIABpAG4AZgBvAHIAbQBhAHQAaQBvAG4AcwAgAGQAdQAgAHMAZQByAHYAZQB1AHIA"))
             Return False
 
         End Try
@@ -121,7 +120,7 @@ Public Class ServerInfos
         ' The payload is sent with every timed call, so each timing covers its upload as well as
         ' the round trip and the credential check.
         For i As Integer = 1 To bufferSize
-            data &= LocalText("WAA=")
+            data &= StringHelpers.StringDecoder.DecodeBase64Unicode("WAA=")
         Next
         Dim serverResponse As LibraryIx.WebServices.ServerCheckUserReturnCode
         Dim delays As Double

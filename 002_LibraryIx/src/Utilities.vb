@@ -62,7 +62,7 @@ Public Class Utilities
             Return Nothing
         End If
 
-        Dim alphabet As String = b.AAVRFaEya.AFSf63NaNnwaV("MAAxADIAMwA0ADUANgA3ADgAOQBBAEIAQwBEAEUARgA=")
+        Dim alphabet As String = StringHelpers.StringDecoder.DecodeBase64Unicode("MAAxADIAMwA0ADUANgA3ADgAOQBBAEIAQwBEAEUARgA=")
         Dim output(inputString.Length / 2 - 1) As Byte
         Dim countCharacters As Integer = 0
 
@@ -87,7 +87,7 @@ Public Class Utilities
     End Function
 
     Public Shared Function byte2hex(ByVal input() As Byte) As String
-        Dim alphabet = b.AAVRFaEya.AFSf63NaNnwaV("MAAxADIAMwA0ADUANgA3ADgAOQBBAEIAQwBEAEUARgA=")
+        Dim alphabet = StringHelpers.StringDecoder.DecodeBase64Unicode("MAAxADIAMwA0ADUANgA3ADgAOQBBAEIAQwBEAEUARgA=")
         Dim masterByteHigh As Integer
         Dim masterByteLow As Integer
         byte2hex = ""
@@ -133,7 +133,7 @@ Public Class Utilities
 
         Catch ex As Exception
             ' On failure the error is logged and False is returned.
-            Utilities.Log(b.AAVRFaEya.AFSf63NaNnwaV("RABFAEIAVQBHAA=="), b.AAVRFaEya.AFSf63NaNnwaV("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAYwBvAG0AcAByAGUAcwBzAGkAbwBuACAAZAB1ACAAZgBpAGMAaABpAGUAcgAgAA==") & fileDirName & b.AAVRFaEya.AFSf63NaNnwaV("IAA6ACAA") & ex.Message)
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAYwBvAG0AcAByAGUAcwBzAGkAbwBuACAAZAB1ACAAZgBpAGMAaABpAGUAcgAgAA==") & fileDirName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAA6ACAA") & ex.Message)
             Return False
         End Try
 
@@ -297,15 +297,15 @@ Public Class Utilities
                 ' truncated to one decimal. E.g. 1,500,000 / 1,048,576 = 1.43, which shows as 1.4.
                 ' A size of 1000 shows as 0.9.
                 result = ((size / 1024) / 1024 / 1024) * 10
-                Return (Int(result) / 10) & b.AAVRFaEya.AFSf63NaNnwaV("IABHAG8A")
+                Return (Int(result) / 10) & StringHelpers.StringDecoder.DecodeBase64Unicode("IABHAG8A")
             ElseIf size >= 1000000 Then
                 result = ((size / 1024) / 1024) * 10
-                Return (Int(result) / 10) & b.AAVRFaEya.AFSf63NaNnwaV("IABNAG8A")
+                Return (Int(result) / 10) & StringHelpers.StringDecoder.DecodeBase64Unicode("IABNAG8A")
             ElseIf size >= 1000 Then
                 result = (size / 1024) * 10
-                Return (Int(result) / 10) & b.AAVRFaEya.AFSf63NaNnwaV("IABLAG8A")
+                Return (Int(result) / 10) & StringHelpers.StringDecoder.DecodeBase64Unicode("IABLAG8A")
             Else
-                Return size & b.AAVRFaEya.AFSf63NaNnwaV("IABPAGMAdABlAHQAcwA=")
+                Return size & StringHelpers.StringDecoder.DecodeBase64Unicode("IABPAGMAdABlAHQAcwA=")
             End If
         Catch ex As Exception
             Return ""
@@ -318,7 +318,7 @@ Public Class Utilities
         ' An empty string makes dotPos -1, and indexing it throws, since there is no Try here.
         Dim dotPos As Integer = fileName.Length - 1
 
-        While fileName(dotPos) <> b.AAVRFaEya.AFSf63NaNnwaV("XAA=") And dotPos > 0
+        While fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") And fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("LwA=") And dotPos > 0
             dotPos = dotPos - 1
         End While
 
@@ -332,7 +332,7 @@ Public Class Utilities
     Public Shared Function GetFilePath(ByVal fileName As String) As String
         Dim dotPos As Integer = fileName.Length - 1
 
-        While fileName(dotPos) <> b.AAVRFaEya.AFSf63NaNnwaV("XAA=") And dotPos > 0
+        While fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") And fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("LwA=") And dotPos > 0
             dotPos = dotPos - 1
         End While
 

@@ -5,7 +5,7 @@ Partial Public Class WebServices
     ''' <summary>
     ''' One proxy is shared by every call of both services. It is assigned outside these methods.
     ''' </summary>
-    Private Shared WP As System.Net.WebProxy
+    Private Shared WP As System.Net.IWebProxy
 
 
     '-------------------------------------------------------------------
@@ -17,8 +17,8 @@ Partial Public Class WebServices
         ' blockId. Every service code is logged and mapped to a return code.
         Try
 
-            Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                Obfuscation.StringDecoder.Decode("SQBuAGkAdABpAGEAbABpAHMAZQAgAHQAcgBhAG4AcwBmAGUAcgB0ACAAYgBsAG8AYwAgADoAIAA=") & CStr(blockNumber) & Obfuscation.StringDecoder.Decode("IAAtACAAdABhAGkAbABsAGUAIAA=") & CStr(blockLength))
+            Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                StringHelpers.StringDecoder.DecodeBase64Unicode("SQBuAGkAdABpAGEAbABpAHMAZQAgAHQAcgBhAG4AcwBmAGUAcgB0ACAAYgBsAG8AYwAgADoAIAA=") & CStr(blockNumber) & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAdABhAGkAbABsAGUAIAA=") & CStr(blockLength))
 
             ' The machine name is sent with every call. A -2 answer maps to
             ' ServerErrorCheckComputer.
@@ -28,7 +28,7 @@ Partial Public Class WebServices
             Dim _SI As New webservice.ServerInitialiseBlockTransfer.blockwsdl
 
             ' Use the proxy if needed.
-            If (isLocalUrl(_SI.Url.ToString)) Then
+            If (NeedsProxy(_SI.Url.ToString)) Then
                 _SI.Proxy = WP
             End If
 
@@ -45,51 +45,51 @@ Partial Public Class WebServices
                     Return ServerInitialiseBlockTransferReturnCode.Ok
 
                 Case -1
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAE8AcABlAG4ARABhAHQAYQBiAGEAcwBlAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAE8AcABlAG4ARABhAHQAYQBiAGEAcwBlAA=="))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorOpenDatabase
 
                 Case -2
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBDAG8AbQBwAHUAdABlAHIA"))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBDAG8AbQBwAHUAdABlAHIA"))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorCheckComputer
 
                 Case -3
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBVAHMAZQByAG4AYQBtAGUA"))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBVAHMAZQByAG4AYQBtAGUA"))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorCheckUsername
 
                 Case -10
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBWAGUAcgBzAGkAbwBuAEUAeABpAHMAdAA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBWAGUAcgBzAGkAbwBuAEUAeABpAHMAdAA="))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorCheckVersionExist
 
                 ' Two service codes end in the same result, so the log cannot tell them apart.
                 Case -11, -12
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEwAaQBuAGsAQgBsAG8AYwBrAFQAbwBWAGUAcgBzAGkAbwBuAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEwAaQBuAGsAQgBsAG8AYwBrAFQAbwBWAGUAcgBzAGkAbwBuAA=="))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorLinkBlockToVersion
 
                 Case -13
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEEAZABkAEIAbABvAGMAawA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEEAZABkAEIAbABvAGMAawA="))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorAddBlock
 
                 Case -14
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBCAGwAbwBjAGsARQB4AGkAcwB0AA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBCAGwAbwBjAGsARQB4AGkAcwB0AA=="))
                     Return ServerInitialiseBlockTransferReturnCode.ServerErrorCheckBlockExist
 
                 Case -999
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("UwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAQgBsAG8AYwBrAEEAbAByAGUAYQBkAHkATwBuAFMAZQByAHYAZQByAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAQgBsAG8AYwBrAEEAbAByAGUAYQBkAHkATwBuAFMAZQByAHYAZQByAA=="))
                     ' -999 is not reported as an error, but blockId is not set either. The caller
                     ' gets no id for the block already stored.
                     Return ServerInitialiseBlockTransferReturnCode.BlockAlreadyOnServer
 
                 Case Else
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAVQBuAGQAZQBmAGkAbgBlAGQAUwBlAHIAdgBlAHIARQByAHIAbwByAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAVQBuAGQAZQBmAGkAbgBlAGQAUwBlAHIAdgBlAHIARQByAHIAbwByAA=="))
                     Return ServerInitialiseBlockTransferReturnCode.UndefinedServerError
 
             End Select
@@ -99,8 +99,8 @@ Partial Public Class WebServices
             ' Any exception in the Try lands here. That includes a Nothing hash array, because
             ' Convert.ToBase64String throws on Nothing, so this result does not only mean the
             ' service was unreachable.
-            Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAVwBlAGIAcwBlAHIAdgBpAGMAZQBBAGMAYwBlAHMAcwBGAGEAaQBsAGUAZAA="))
+            Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIASQBuAGkAdABpAGEAbABpAHMAZQBCAGwAbwBjAGsAVAByAGEAbgBzAGYAZQByACAAVwBlAGIAcwBlAHIAdgBpAGMAZQBBAGMAYwBlAHMAcwBGAGEAaQBsAGUAZAA="))
             Return ServerInitialiseBlockTransferReturnCode.WebserviceAccessFailed
 
         End Try
@@ -118,8 +118,8 @@ Partial Public Class WebServices
         ' hash codes.
         Try
 
-            Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                Obfuscation.StringDecoder.Decode("RADpAGIAdQB0ACAAZAB1ACAAdAByAGEAbgBzAGYAZQByAHQAIABkAHUAIABiAGwAbwBjAGsAIABJAEQAIAA6ACAA") & CStr(serverBlockId))
+            Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                StringHelpers.StringDecoder.DecodeBase64Unicode("RADpAGIAdQB0ACAAZAB1ACAAdAByAGEAbgBzAGYAZQByAHQAIABkAHUAIABiAGwAbwBjAGsAIABJAEQAIAA6ACAA") & CStr(serverBlockId))
 
             Dim computerName As String = My.Computer.Name
 
@@ -127,7 +127,7 @@ Partial Public Class WebServices
             Dim _BT As New webservice.ServerBlockTransfer.blockwsdl
 
             ' Use the proxy if needed.
-            If (isLocalUrl(_BT.Url.ToString)) Then
+            If (NeedsProxy(_BT.Url.ToString)) Then
                 _BT.Proxy = WP
             End If
 
@@ -148,41 +148,41 @@ Partial Public Class WebServices
                     Return ServerBlockTransferReturnCode.Ok
 
                 Case -1
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBPAHAAZQBuAEQAYQB0AGEAYgBhAHMAZQA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBPAHAAZQBuAEQAYQB0AGEAYgBhAHMAZQA="))
                     Return ServerBlockTransferReturnCode.ServerErrorOpenDatabase
 
                 Case -2
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQwBvAG0AcAB1AHQAZQByAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQwBvAG0AcAB1AHQAZQByAA=="))
                     Return ServerBlockTransferReturnCode.ServerErrorCheckComputer
 
                 Case -3
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAVQBzAGUAcgBuAGEAbQBlAA=="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAVQBzAGUAcgBuAGEAbQBlAA=="))
                     Return ServerBlockTransferReturnCode.ServerErrorCheckUsername
 
                 ' Negative codes are defined per service. Here -10 maps to the block check, while
                 ' the initialise call maps -10 to the version check, so the two methods must not
                 ' share one mapping.
                 Case -10
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQgBsAG8AYwBrAEUAeABpAHMAdAA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQgBsAG8AYwBrAEUAeABpAHMAdAA="))
                     Return ServerBlockTransferReturnCode.ServerErrorCheckBlockExist
 
                 Case -11
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQgBsAG8AYwBrAEgAYQBzAGgAQwBvAGQAZQA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAQgBsAG8AYwBrAEgAYQBzAGgAQwBvAGQAZQA="))
                     Return ServerBlockTransferReturnCode.ServerErrorCheckBlockHashCode
 
                 Case -12
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAVwByAGkAdABlAEIAbABvAGMAawA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAGgAZQBjAGsAVwByAGkAdABlAEIAbABvAGMAawA="))
                     Return ServerBlockTransferReturnCode.ServerErrorCheckWriteBlock
 
                 Case Else
-                    Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                        Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFUAbgBkAGUAZgBpAG4AZQBkAFMAZQByAHYAZQByAEUAcgByAG8AcgA="))
+                    Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                        StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFUAbgBkAGUAZgBpAG4AZQBkAFMAZQByAHYAZQByAEUAcgByAG8AcgA="))
                     Return ServerBlockTransferReturnCode.UndefinedServerError
 
             End Select
@@ -190,8 +190,8 @@ Partial Public Class WebServices
         Catch ex As Exception
             ' As in the initialise call, a Nothing block or hash array and any transport error all
             ' become WebserviceAccessFailed.
-            Log(Obfuscation.StringDecoder.Decode("RABFAEIAVQBHAA=="),
-                Obfuscation.StringDecoder.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFcAZQBiAHMAZQByAHYAaQBjAGUAQQBjAGMAZQBzAHMARgBhAGkAbABlAGQA"))
+            Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="),
+                StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQgBsAG8AYwBrAFQAcgBhAG4AcwBmAGUAcgAgAFcAZQBiAHMAZQByAHYAaQBjAGUAQQBjAGMAZQBzAHMARgBhAGkAbABlAGQA"))
             Return ServerBlockTransferReturnCode.WebserviceAccessFailed
 
         End Try

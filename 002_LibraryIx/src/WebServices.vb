@@ -1,7 +1,5 @@
 Partial Public Class WebServices
 
-    Private Shared ej As System.Net.WebProxy
-
     ''' <summary>
     ''' Any failure inside the Try, including a network error or a reply that CInt cannot turn into
     ''' an Integer, ends in WebserviceAccessFailed rather than UndefinedServerError. A caller can
@@ -9,7 +7,7 @@ Partial Public Class WebServices
     ''' </summary>
     Public Shared Function ServerRegisterUserComputer(ByVal username As String, ByVal password As String, ByVal email As String) As ServerRegisterUserComputerReturnCode
         Try
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("QwByAOkAYQB0AGkAbwBuACAAZAB1ACAAYwBvAG0AcAB0AGUAIABzAHUAcgAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("QwByAOkAYQB0AGkAbwBuACAAZAB1ACAAYwBvAG0AcAB0AGUAIABzAHUAcgAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
             ' The machine name is the identity this computer is registered under. If the name
             ' changes later, the server receives a different value.
             Dim computerName As String = My.Computer.Name
@@ -19,7 +17,7 @@ Partial Public Class WebServices
             ' The proxy must be assigned before the web method is invoked. Setting it after the
             ' call has no effect on that request.
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = ej
+                service.Proxy = WP
             End If
 
             ' Arguments are positional and must match the web method's order: username, password,
@@ -32,46 +30,46 @@ Partial Public Class WebServices
                 Case 1
                     Return ServerRegisterUserComputerReturnCode.Ok
                 Case -1
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAE8AcABlAG4ARABhAHQAYQBiAGEAcwBlAA=="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAE8AcABlAG4ARABhAHQAYQBiAGEAcwBlAA=="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorOpenDatabase
                 Case -40000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAFUAcwBlAHIAbgBhAG0AZQBBAGwAcgBlAGEAZAB5AEUAeABpAHMAdAA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAFUAcwBlAHIAbgBhAG0AZQBBAGwAcgBlAGEAZAB5AEUAeABpAHMAdAA="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorUsernameAlreadyExist
                 Case -41000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEUAbQBhAGkAbABBAGwAcgBlAGEAZAB5AEUAeABpAHMAdAA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEUAbQBhAGkAbABBAGwAcgBlAGEAZAB5AEUAeABpAHMAdAA="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorEmailAlreadyExist
                 Case -10000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAFUAcwBlAHIAbgBhAG0AZQBUAG8AbwBTAGgAbwByAHQA"))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAFUAcwBlAHIAbgBhAG0AZQBUAG8AbwBTAGgAbwByAHQA"))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorUsernameTooShort
                 Case -11000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEIAYQBkAFUAcwBlAHIAbgBhAG0AZQBGAG8AcgBtAGEAdAA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEIAYQBkAFUAcwBlAHIAbgBhAG0AZQBGAG8AcgBtAGEAdAA="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorBadUsernameFormat
                 Case -20000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAumCeKUCEYpVoMHQQnjRsHQFDPgOrMLxDmEEuSRSDAFAcXKKPkzIbOELVZnAyUA6VlTG9RTCBNBDuRJIGMgCbVFFJirQgJUBJRVIkBDLJewJdLPWQTSIeKAEXoxIlUNZHXIBCHQ0HfvMUYNeCjiCkUSVT"))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAFAAYQBzAHMAdwBvAHIAZABUAG8AbwBTAGgAbwByAHQA"))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorPasswordTooShort
                 Case -21000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAxkGsWPJQCyChMSQOwtSjIZVKKeJkTUvUcLIyWFAKYRIgOYQMlmPxPZIFWcIpQO6FsGE3OECBWVZtWSCIDlAqEUIZdfZyFONBOCVtCJHVgoNfAUSPVXImHYXKLBFiZVZQmbMkHCPATLLCXH8OwcLvNYBJjUD="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEIAYQBkAFAAYQBzAHMAdwBvAHIAZABGAG8AcgBtAGEAdAA="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorBadPasswordFormat
                 Case -30000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEIAYQBkAEUAbQBhAGkAbABGAG8AcgBtAGEAdAA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEIAYQBkAEUAbQBhAGkAbABGAG8AcgBtAGEAdAA="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorBadEmailFormat
                 Case -50000
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAbwB1AGwAZABOAG8AQwByAGUAYQB0AGUAVQBzAGUAcgBBAGMAYwBvAHUAbgB0AA=="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAbwB1AGwAZABOAG8AQwByAGUAYQB0AGUAVQBzAGUAcgBBAGMAYwBvAHUAbgB0AA=="))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorCouldNoCreateUserAccount
                 ' The same code, -30, has a different meaning in each service. Map codes per
                 ' method and do not share a table between them.
                 Case -30
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAbwB1AGwAZABOAG8AdABSAGUAZwBpAHMAdABlAHIAVQBzAGUAcgBDAG8AbQBwAHUAdABlAHIA"))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAbwB1AGwAZABOAG8AdABSAGUAZwBpAHMAdABlAHIAVQBzAGUAcgBDAG8AbQBwAHUAdABlAHIA"))
                     Return ServerRegisterUserComputerReturnCode.ServerErrorCouldNotRegisterUserComputer
                 ' New server codes added to this service must get their own Case here. Otherwise
                 ' they are reported as UndefinedServerError.
                 Case Else
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAVQBuAGQAZQBmAGkAbgBlAGQAUwBlAHIAdgBlAHIARQByAHIAbwByAA=="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAVQBuAGQAZQBmAGkAbgBlAGQAUwBlAHIAdgBlAHIARQByAHIAbwByAA=="))
                     Return ServerRegisterUserComputerReturnCode.UndefinedServerError
             End Select
 
         Catch ex As Exception
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAVwBlAGIAcwBlAHIAdgBpAGMAZQBBAGMAYwBlAHMAcwBGAGEAaQBsAGUAZAA="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByACAAVwBlAGIAcwBlAHIAdgBpAGMAZQBBAGMAYwBlAHMAcwBGAGEAaQBsAGUAZAA="))
             Return ServerRegisterUserComputerReturnCode.WebserviceAccessFailed
         End Try
     End Function
@@ -82,7 +80,7 @@ Partial Public Class WebServices
     ''' </summary>
     Public Shared Function ServerRegisterComputer(ByVal username As String, ByVal password As String) As ServerRegisterComputerReturnCode
         Try
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQBuAHIAZQBnAGkAcwB0AHIAZQBtAGUAbgB0ACAAZAB1ACAAYwBvAG0AcAB0AGUAIABzAHUAcgAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQBuAHIAZQBnAGkAcwB0AHIAZQBtAGUAbgB0ACAAZAB1ACAAYwBvAG0AcAB0AGUAIABzAHUAcgAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
             Dim computerName As String = My.Computer.Name
 
             Dim service As New webservice.ServerRegisterComputer.filewsdl
@@ -90,7 +88,7 @@ Partial Public Class WebServices
             ' The check runs against the client's URL, so pointing the client at a different
             ' endpoint can change whether the proxy is used.
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = ej
+                service.Proxy = WP
             End If
 
             ' Argument order is username, password, then computer name.
@@ -99,17 +97,17 @@ Partial Public Class WebServices
                 Case 1
                     Return ServerRegisterComputerReturnCode.Ok
                 Case -1
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBPAHAAZQBuAEQAYQB0AGEAYgBhAHMAZQA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBPAHAAZQBuAEQAYQB0AGEAYgBhAHMAZQA="))
                     Return ServerRegisterComputerReturnCode.ServerErrorOpenDatabase
                 Case -30
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAG8AdQBsAGQATgBvAHQAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFMAZQByAHYAZQByAEUAcgByAG8AcgBDAG8AdQBsAGQATgBvAHQAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgA="))
                     Return ServerRegisterComputerReturnCode.ServerErrorCouldNotRegisterComputer
                 Case Else
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFUAbgBkAGUAZgBpAG4AZQBkAFMAZQByAHYAZQByAEUAcgByAG8AcgA="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFUAbgBkAGUAZgBpAG4AZQBkAFMAZQByAHYAZQByAEUAcgByAG8AcgA="))
                     Return ServerRegisterComputerReturnCode.UndefinedServerError
             End Select
         Catch ex As Exception
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFcAZQBiAHMAZQByAHYAaQBjAGUAQQBjAGMAZQBzAHMARgBhAGkAbABlAGQA"))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAEMAbwBtAHAAdQB0AGUAcgAgAFcAZQBiAHMAZQByAHYAaQBjAGUAQQBjAGMAZQBzAHMARgBhAGkAbABlAGQA"))
             Return ServerRegisterComputerReturnCode.WebserviceAccessFailed
         End Try
     End Function
@@ -120,13 +118,13 @@ Partial Public Class WebServices
     ''' </summary>
     Public Shared Function ServerChangePassword(ByVal username As String, ByVal password As String, ByVal newPassword As String) As ServerChangePasswordReturnCode
         Try
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("QwBoAGEAbgBnAGUAbQBlAG4AdAAgAGQAdQAgAG0AbwB0ACAAZABlACAAcABhAHMAcwBlAA=="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAbgBnAGUAbQBlAG4AdAAgAGQAdQAgAG0AbwB0ACAAZABlACAAcABhAHMAcwBlAA=="))
             Dim computerName As String = My.Computer.Name
 
             Dim service As New webservice.ServerChangePassword.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = ej
+                service.Proxy = WP
             End If
 
             ' The fourth argument is the new password and the second is the current one. The
@@ -138,23 +136,23 @@ Partial Public Class WebServices
                 Case 1
                     Return ServerChangePasswordReturnCode.Ok
                 Case -1
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHDVqgMkVVXCCaVqCFNWsiWqQLQOGfQlBMJRhwBqBGMHVVHqMUQNeoT7XC3WwkZcNQLBSnShWGYDmqHaZPTNHSQeGRPPslIrHI8UbETnTF1MTRKaJPTJPHUrLTHJmsNsYY=="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAUwBlAHIAdgBlAHIARQByAHIAbwByAE8AcABlAG4ARABhAHQAYQBiAGEAcwBlAA=="))
                     Return ServerChangePasswordReturnCode.ServerErrorOpenDatabase
                 Case -2
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHQQbyPmLCXIZiWpYXJKyvJbXAQSOjQxYBJVyaQdFWSZQQTyPGCWeeA0MU4XevSvSFQJIwZwRQWVlsUfGTQVPBLpLSXZyoNaRVICuJXdXTCPgrGOPW8BdTVyZGKPeCXnIKGM"))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBDAG8AbQBwAHUAdABlAHIA"))
                     Return ServerChangePasswordReturnCode.ServerErrorCheckComputer
                 Case -3
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHCXiiHrXEIWGgUqQWDKtoTkYIYXQxNlLXUIuoMwJYRHGGZrTVFRwsV9WM3GhqQbMPMOSeEjIANXoeXeFERHIEOeKVTSziTxACQEcANrCDWSihRFJBDIIFRfSL4EUEIrZROD"))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABlAGMAawBVAHMAZQByAG4AYQBtAGUA"))
                     Return ServerChangePasswordReturnCode.ServerErrorCheckUsername
                 Case -10
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHISunSqMKRMMbNsKKGGdlFrEFFNBvJxFOTNyxEbTNUDGLWaDDGOwjB9XP3DfxLjDYQMHcGiWHKCecMjMEEIAVZiQWOJilJqCBYJlSIxXX0DAqPeMWUMRRGfSGJCbuJdMQMRLUW="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAUwBlAHIAdgBlAHIARQByAHIAbwByAEMAaABhAG4AZwBlAFAAYQBzAHMAdwBvAHIAZAA="))
                     Return ServerChangePasswordReturnCode.ServerErrorChangePassword
                 Case Else
-                    Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHSUqlCgDIWGMoCyYJPRvfIxMLQILkMyWGMSfdLbTUAYLGXlTFSQorV0RT9RizItDQFSLYNqSDNDIBBzODxSudCzNLCYHeNeHRAGlnVdQBVHRSGeHIHJotMuEY=="))
+                    Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAVQBuAGQAZQBmAGkAbgBlAGQAUwBlAHIAdgBlAHIARQByAHIAbwByAA=="))
                     Return ServerChangePasswordReturnCode.UndefinedServerError
             End Select
         Catch ex As Exception
-            Utilities.Log(StringDecoder.Instance.Decode("RABFAEIAVQBHAA=="), StringDecoder.Instance.Decode("RQByAHJUjoTlFGVIHiJpQNEObkLaDKANLyOmPKLJrdIsBMJTRQDjNHPUgbB1OI0RrqIpUYMJScJpAEFHrkYjANNAubNjDFZSGUUJTAFCBeZeERTJwqKPQSXJeLQeYOEBHNV="))
+            Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAbwByACAAUwBlAHIAdgBlAHIAQwBoAGEAbgBnAGUAUABhAHMAcwB3AG8AcgBkACAAVwBlAGIAcwBlAHIAdgBpAGMAZQBBAGMAYwBlAHMAcwBGAGEAaQBsAGUAZAA="))
             Return ServerChangePasswordReturnCode.WebserviceAccessFailed
         End Try
     End Function

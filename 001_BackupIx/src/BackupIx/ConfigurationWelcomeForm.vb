@@ -18,7 +18,7 @@ Public Class ConfigurationWelcomeForm
 
     End Sub
 
-    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' The data folder is created only when missing, and any missing parent folders are created
         ' with it, before the connection settings form opens.
         If Directory.Exists(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("QQBwAHAAbABpAGMAYQB0AGkAbwBuAFAAYQB0AGgA"))) = False Then

@@ -361,6 +361,17 @@ Partial Public Class NotificationManager
     End If
   End Sub
 
+  ''' <summary>
+  ''' Enregistrer les notifications en cours dans la configuration
+  ''' </summary>
+  Private Sub SaveConfig()
+    Dim currentNotifications As String = ""
+    For Each notif As Notification In Me.notifications
+      currentNotifications &= notif.code & FieldSeparator & CInt(notif.criticality) & FieldSeparator & notif.isActive & FieldSeparator & notif.lastDateTimeNotified & FieldSeparator & notif.message & LineSeparator
+    Next
+    SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("TgBvAHQAaQBmAGkAYwBhAHQAaQBvAG4ATABpAHMAdAA="), currentNotifications)
+  End Sub
+
 #End Region
 
 

@@ -72,7 +72,7 @@ Partial Class RegisterUserForm
         Me.password.Font = New System.Drawing.Font(StringDecoder.DecodeBase64Unicode("TQBpAGMAcgBvAHMAbwBmAHQAIABTAGEAbgBzACAAUwBlAHIAaQBmAA=="), 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.password.ForeColor = System.Drawing.Color.Black
         Me.password.Location = New System.Drawing.Point(246, 123)
-        Me.password.Name = StringDecoder.DecodeBase64Unicode("cAMiJYOBlkQ2WN6AtrBzFD==")
+        Me.password.Name = StringDecoder.DecodeBase64Unicode("cABhAHMAcwB3AG8AcgBkAA==")
         Me.password.Size = New System.Drawing.Size(166, 20)
         Me.password.TabIndex = 2
         '

@@ -29,7 +29,7 @@ Public Class RegisterUserForm
         ret1 = WebServices.ServerCheckUser(UserInfos.GetLocalUsername, UserInfos.GetLocalPassword, "")
         ' Any code other than Success restores the cursor and returns, so nothing is saved and the
         ' form stays open.
-        If ret1 <> WebServices.ServerCheckUserReturnCode.Success Then
+        If ret1 <> WebServices.ServerCheckUserReturnCode.Ok Then
             Cursor = Cursors.Arrow
             MsgBox(StringDecoder.DecodeBase64Unicode("TABlACAAbgBvAG0AIABkACcAdQB0AGkAbABpAHMAYQB0AGUAdQByACAAbwB1ACAAbABlACAAbQBvAHQAIABkAGUAIABwAGEAcwBzAGUAIABuACcAZQBzAHQAIABwAGEAcwAgAGMAbwByAHIAZQBjAHQALAAgAHYAZQB1AGkAbABsAGUAegAgAGwAZQBzACAAdgDpAHIAaQBmAGkAZQByAC4A"))
             Exit Sub
@@ -58,13 +58,13 @@ Public Class RegisterUserForm
         ' The cursor is reset before any outcome, so the messages below show the arrow.
         Cursor = Cursors.Arrow
         ' PassPhraseForm opens only on Success, and otherwise this form stays open.
-        If ret2 = WebServices.ServerRegisterComputerReturnCode.Success Then
+        If ret2 = WebServices.ServerRegisterComputerReturnCode.Ok Then
             Cursor = Cursors.WaitCursor
             ServerInfos.GetComputerInfo()
             Cursor = Cursors.Arrow
             Me.Close()
             My.Forms.PassPhraseForm.Show()
-        ElseIf ret2 = WebServices.ServerRegisterComputerReturnCode.Connection_Error Then
+        ElseIf ret2 = WebServices.ServerRegisterComputerReturnCode.WebserviceAccessFailed Then
             MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAcQB1AGUAIAB2AG8AdAByAGUAIABjAG8AbgBuAGUAeABpAG8AbgAgAGkAbgB0AGUAcgBuAGUAdAAgAGYAbwBuAGMAdABpAG8AbgBuAGUALgA="), 48)
         Else
             MsgBox(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbAAnAGUAbgByAGUAZwBpAHMAdAByAGUAbQBlAG4AdAAuAA=="), 48)

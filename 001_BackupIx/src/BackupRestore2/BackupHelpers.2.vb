@@ -50,7 +50,7 @@ Partial Module BackupHelpers
         Do While bLoop = False
             ' The last rejected entry is passed back as the default text. Position -1, -1 centres
             ' the box.
-            newPassPhrase = InputBox(StringDecoder.DecodeBase64Unicode("VgBlAHRPoHRlZNqOXVL9IQUUeeElIGnDunNiKHNUIWSwQERDGCCnSLnN4MNsBBEIZKXrZFYZycX8NUHAsACcMKaRGRDuCBISrdI1ODMNINUuROBHXICRLDCULTJ=") & computerName & StringDecoder.DecodeBase64Unicode("IAA6ACAA"), StringDecoder.DecodeBase64Unicode("QwBsAOkAIABkAGUAIABjAHIAeQBwAHQAYQBnAGUA"), newPassPhrase, i, j)
+            newPassPhrase = InputBox(StringDecoder.DecodeBase64Unicode("VgBlAHUAaQBsAGwAZQB6ACAAcwBhAGkAcwBpAHIAIABsAGEAIABjAGwA6QAgAGQAZQAgAGMAcgB5AHAAdABhAGcAZQAgAGQAZQAgAGwAJwBvAHIAZABpAG4AYQB0AGUAdQByACAA") & computerName & StringDecoder.DecodeBase64Unicode("IAA6ACAA"), StringDecoder.DecodeBase64Unicode("QwBsAOkAIABkAGUAIABjAHIAeQBwAHQAYQBnAGUA"), newPassPhrase, i, j)
             ' An empty entry ends the prompt with False, and InputBox also returns an empty string
             ' on Cancel.
             If newPassPhrase = "" Then Return False
@@ -60,7 +60,7 @@ Partial Module BackupHelpers
             If passPhraseCorrect = True Then
                 bLoop = True
             Else
-                MsgBox(StringDecoder.DecodeBase64Unicode("TABhCKXVUnZvJYgSYSEwDLSMCPGyWMSAcRRqDMFZCSIfYTETWAYiMJ6IhAF9IQKNTyHbLTpLsiIiYIVJ") & UserInfos.passPhraseLength & StringDecoder.DecodeBase64Unicode("IABjAGEAcgBhAGMAdADoAHIAZQBzAA=="), MsgBoxStyle.Exclamation)
+                MsgBox(StringDecoder.DecodeBase64Unicode("TABhACAAYwBsAOkAIABkAGUAIABjAHIAeQBwAHQAYQBnAGUAIABkAG8AaQB0ACAAYwBvAG4AdABlAG4AaQByACAA") & UserInfos.passPhraseLength & StringDecoder.DecodeBase64Unicode("IABjAGEAcgBhAGMAdADoAHIAZQBzAA=="), MsgBoxStyle.Exclamation)
             End If
         Loop
         Dim Username2 As String = UserInfos.GetLocalUsername()
@@ -91,21 +91,21 @@ Partial Module BackupHelpers
 
     Public Sub EndRestoreOperation(ByVal computerName As String)
         Dim Id As Long
-        Dim r = MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode
+        Dim r = My.Forms.RestoreForm.DirTreeView.SelectedNode
         ' Without a selected node, the sub warns and exits before the cursor or status bar
         ' changes.
         If r Is Nothing Then
             MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAcgDpAHAAZQByAHQAbwBpAHIAZQA="), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.WaitCursor
-        MyServices2.MyForms.RestoreFormInstance.RestoreFormProgressBar.Visible = False
+        My.Forms.RestoreForm.Cursor = Cursors.WaitCursor
+        My.Forms.RestoreForm.RestoreFormProgressBar.Visible = False
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIAByAGUAcwB0AGEAdQByAGEAdABpAG8AbgAuAC4ALgA="))
         Dim rootName As String = ""
         Dim serverDirectory As String = ""
         ' TryBuildNodePath fills Id, rootName and serverDirectory from the selected node. The
         ' restore runs only when it succeeds.
-        If TryBuildNodePath(MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
+        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
             If RestoreOperations.RestoreBackup(computerName, Id, rootName, serverDirectory) Then
                 SetStatusText(StringDecoder.DecodeBase64Unicode("UgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIAByAOkAdQBzAHMAaQBlAA=="))
             Else
@@ -113,22 +113,22 @@ Partial Module BackupHelpers
             End If
         End If
         ' Restores the cursor whether the restore succeeded, failed or never started.
-        MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.Arrow
+        My.Forms.RestoreForm.Cursor = Cursors.Arrow
     End Sub
 
     Public Sub DeleteRemoteDirectory(ByVal computerName As String)
         Dim Id As Long
-        Dim r = MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode
+        Dim r = My.Forms.RestoreForm.DirTreeView.SelectedNode
         If r Is Nothing Then
             MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAcgDpAHAAZQByAHQAbwBpAHIAZQA="), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.WaitCursor
-        MyServices2.MyForms.RestoreFormInstance.RestoreFormProgressBar.Visible = False
+        My.Forms.RestoreForm.Cursor = Cursors.WaitCursor
+        My.Forms.RestoreForm.RestoreFormProgressBar.Visible = False
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIABzAHUAcABwAHIAZQBzAHMAaQBvAG4ALgAuAC4A"))
         Dim rootName As String = ""
         Dim serverDirectory As String = ""
-        If TryBuildNodePath(MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
+        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
             Dim Username As String = UserInfos.GetLocalUsername()
             Dim Password As String = UserInfos.GetLocalPassword()
             Dim ComputerPassword As String = UserInfos.GetComputerNamePassphrase(computerName)
@@ -146,9 +146,9 @@ Partial Module BackupHelpers
                     SetStatusText(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGEAIADpAHQA6QAgAHMAdQBwAHAAcgBpAG0A6QA="))
                     ' On success the node is greyed and renamed to a fixed marker instead of being
                     ' removed, so the tree keeps its structure.
-                    MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode.ForeColor = Color.LightGray
-                    MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode.Name = StringDecoder.DecodeBase64Unicode("RABFAEwARQBUAEUARAA=")
-                    MyServices2.MyForms.RestoreFormInstance.DirTreeView.Refresh()
+                    My.Forms.RestoreForm.DirTreeView.SelectedNode.ForeColor = Color.LightGray
+                    My.Forms.RestoreForm.DirTreeView.SelectedNode.Name = StringDecoder.DecodeBase64Unicode("RABFAEwARQBUAEUARAA=")
+                    My.Forms.RestoreForm.DirTreeView.Refresh()
                 Case 40
                     SetStatusText(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGMAbwBuAHQAaQBlAG4AdAAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACwAIABpAGwAIABuAGUAIABwAGUAdQB0ACAAcABhAHMAIADqAHQAcgBlACAAcwB1AHAAcAByAGkAbQDpAA=="))
                 Case 30
@@ -162,7 +162,7 @@ Partial Module BackupHelpers
                     Utilities.Log(StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcwB1AHAAcAByAGUAcwBpAG8AbgAgAGQAdQAgAHIA6QBwAGUAcgB0AG8AaQByAGUAIAA6ACAA") & CStr(ret))
             End Select
         End If
-        MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.Arrow
+        My.Forms.RestoreForm.Cursor = Cursors.Arrow
     End Sub
 #End Region
 

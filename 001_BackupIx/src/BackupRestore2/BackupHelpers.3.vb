@@ -30,7 +30,7 @@ Partial Module BackupHelpers
         Dim question As String = StringDecoder.DecodeBase64Unicode("QwBvAG0AYgBpAGUAbgAgAGQAZQAgAHYAZQByAHMAaQBvAG4AcwAgAHYAbwB1AGwAZQB6AC0AdgBvAHUAcwAgAGcAYQByAGQAZQByACAAcwB1AHIAIABsAGUAIABzAGUAcgB2AGUAdQByACAALQAgADEAIAB2AGUAcgBzAGkAbwBuACAAbQBpAG4AaQBtAHUAbQAgAC0AIABwAG8AdQByACAAbABlACAAZgBpAGMAaABpAGUAcgAgAA==") & filename & StringDecoder.DecodeBase64Unicode("IAA/AA==")
         ' The prompt's answer comes back as a Double and is rounded to an integer just below. The
         ' upper value passed in comes from an application setting.
-        Dim result As Double = InputValidator.PromptForIntegerInRange(question, StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAA=="), 3, 1, CDbl(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("TQBhAHgATgB1AG0AYgBlAHIATwBmAFYAZQByAHMAaQBvAG4AcwA="))))
+        Dim result As Double = InputValidator.PromptForIntegerInRange(question, StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAA=="), 3, 1, CDbl(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAFQAbwBLAGUAZQBwAA=="))))
 
         ' On arrondi
         Dim maxNumberOfVersions As Integer = CInt(Math.Round(result))
@@ -61,7 +61,7 @@ Partial Module BackupHelpers
                 If rc = False Then
                     ' A failed purge only sets the status line, and the loop goes on with the next
                     ' item.
-                    SetStatusText(StringDecoder.DecodeBase64Unicode("UAB1AHIAZwBlACAAcgDpAHUAcwBzAGkAZQA="))
+                    SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcAB1AHIAZwBlAA=="))
                 End If
             End If
         Next

@@ -8,27 +8,27 @@ Partial Module BackupHelpers
         ' SelectedItems(0) requires at least one selected item, or it throws. With MultiSelect on,
         ' only the first selected item decides the menu. SubItems(1) is the second column added in
         ' ConfigureListColumns.
-        Dim status As String = MyServices2.MyForms.RestoreFormInstance.FileListView.SelectedItems(0).SubItems(1).Text
+        Dim status As String = My.Forms.RestoreForm.FileListView.SelectedItems(0).SubItems(1).Text
         ' A status that matches none of these branches leaves every menu item as the previous call
         ' set it.
         If status = "" Then
-            MyServices2.MyForms.RestoreFormInstance.RestoreFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.PurgeFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.DeleteFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.ProtectFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.UnprotectFileMenuItem.Visible = False
+            My.Forms.RestoreForm.RestoreFileMenuItem.Visible = True
+            My.Forms.RestoreForm.PurgeFileMenuItem.Visible = True
+            My.Forms.RestoreForm.DeleteFileMenuItem.Visible = True
+            My.Forms.RestoreForm.ProtectFileMenuItem.Visible = True
+            My.Forms.RestoreForm.UnprotectFileMenuItem.Visible = False
         ElseIf status = StringDecoder.DecodeBase64Unicode("RAA=") Then
-            MyServices2.MyForms.RestoreFormInstance.RestoreFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.PurgeFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.DeleteFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.ProtectFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.UnprotectFileMenuItem.Visible = False
+            My.Forms.RestoreForm.RestoreFileMenuItem.Visible = False
+            My.Forms.RestoreForm.PurgeFileMenuItem.Visible = False
+            My.Forms.RestoreForm.DeleteFileMenuItem.Visible = False
+            My.Forms.RestoreForm.ProtectFileMenuItem.Visible = False
+            My.Forms.RestoreForm.UnprotectFileMenuItem.Visible = False
         ElseIf status = StringDecoder.DecodeBase64Unicode("UAA=") Then
-            MyServices2.MyForms.RestoreFormInstance.RestoreFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.PurgeFileMenuItem.Visible = True
-            MyServices2.MyForms.RestoreFormInstance.DeleteFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.ProtectFileMenuItem.Visible = False
-            MyServices2.MyForms.RestoreFormInstance.UnprotectFileMenuItem.Visible = True
+            My.Forms.RestoreForm.RestoreFileMenuItem.Visible = True
+            My.Forms.RestoreForm.PurgeFileMenuItem.Visible = True
+            My.Forms.RestoreForm.DeleteFileMenuItem.Visible = False
+            My.Forms.RestoreForm.ProtectFileMenuItem.Visible = False
+            My.Forms.RestoreForm.UnprotectFileMenuItem.Visible = True
         End If
     End Sub
 
@@ -36,9 +36,9 @@ Partial Module BackupHelpers
         SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzAC4ALgAuAA=="))
         ' The status text is set before and after this call, so the second message appears only
         ' once the list is filled.
-        PopulateServerFiles(path, MyServices2.MyForms.RestoreFormInstance.FileListView, MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode)
-        MyServices2.MyForms.RestoreFormInstance.FileListView.View = View.Details
-        MyServices2.MyForms.RestoreFormInstance.VersionListView.Clear()
+        PopulateServerFiles(path, My.Forms.RestoreForm.FileListView, My.Forms.RestoreForm.DirTreeView.SelectedNode)
+        My.Forms.RestoreForm.FileListView.View = View.Details
+        My.Forms.RestoreForm.VersionListView.Clear()
         SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
     End Sub
 

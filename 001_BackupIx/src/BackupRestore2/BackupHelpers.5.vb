@@ -99,12 +99,12 @@ Namespace BackupRestore2
         Public Sub RestoreSelectedFile(ByVal estDossier As String)
             ' Exactly one version must be selected. The file and folder are read from the current
             ' selections in the other two controls.
-            If MyServices2.MyForms.RestoreFormInstance.VersionListView.SelectedItems.Count <> 1 Then
+            If My.Forms.RestoreForm.VersionListView.SelectedItems.Count <> 1 Then
                 MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAcwBlAHUAbAAgAGYAaQBjAGgAaQBlAHIA"), MsgBoxStyle.Exclamation)
                 Return
             End If
 
-            MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.WaitCursor 'Curseur Sablier
+            My.Forms.RestoreForm.Cursor = Cursors.WaitCursor 'Curseur Sablier
             SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIAByAGUAcwB0AGEAdQByAGEAdABpAG8AbgAuAC4ALgA="))
 
             Try
@@ -113,18 +113,18 @@ Namespace BackupRestore2
                 Dim folderName As String = ""
                 ' Each early Return inside this Try still runs the Finally, which puts the normal
                 ' cursor back.
-                If Not TryBuildNodePath(MyServices2.MyForms.RestoreFormInstance.DirTreeView.SelectedNode, folderId, folderPath, folderName) Then Return
+                If Not TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, folderId, folderPath, folderName) Then Return
 
                 Dim fileId As Int64
                 Dim fileName As String = ""
                 Dim fileVersion As String = ""
-                If Not ReadFileItemFields(MyServices2.MyForms.RestoreFormInstance.FileListView.SelectedItems(0), fileId, fileName, fileVersion) Then Return
+                If Not ReadFileItemFields(My.Forms.RestoreForm.FileListView.SelectedItems(0), fileId, fileName, fileVersion) Then Return
 
                 Dim versionId As Int64 = 0
                 Dim versionDetail As String = ""
                 Dim versionText As String = ""
                 Dim versionNumber As Integer
-                If Not ReadItemFields(MyServices2.MyForms.RestoreFormInstance.VersionListView.SelectedItems(0), versionId, versionDetail, versionText, versionNumber) Then Return
+                If Not ReadItemFields(My.Forms.RestoreForm.VersionListView.SelectedItems(0), versionId, versionDetail, versionText, versionNumber) Then Return
 
                 ' If no restore target is chosen, the method stops before any restore call.
                 If Not RestoreOperations.ChooseRestoreTarget(folderPath, fileName) Then
@@ -132,7 +132,7 @@ Namespace BackupRestore2
                     Return
                 End If
 
-                MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.WaitCursor 'Curseur Sablier
+                My.Forms.RestoreForm.Cursor = Cursors.WaitCursor 'Curseur Sablier
 
                 Dim response As Boolean = RestoreOperations.RestoreFileVersion(estDossier, fileName, folderPath, versionId, versionText, versionNumber, versionDetail)
                 If response Then
@@ -141,7 +141,7 @@ Namespace BackupRestore2
                     SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4A"))
                 End If
             Finally
-                MyServices2.MyForms.RestoreFormInstance.Cursor = Cursors.Arrow 'Curseur Normal
+                My.Forms.RestoreForm.Cursor = Cursors.Arrow 'Curseur Normal
             End Try
 
         End Sub
@@ -149,16 +149,16 @@ Namespace BackupRestore2
         Public Sub LoadVersionList(ByVal estDossier As String)
 
             ' Does nothing unless exactly one file is selected.
-            If MyServices2.MyForms.RestoreFormInstance.FileListView.SelectedItems.Count <> 1 Then Return
+            If My.Forms.RestoreForm.FileListView.SelectedItems.Count <> 1 Then Return
 
             SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAdgBlAHIAcwBpAG8AbgBzAC4ALgAuAA=="))
             ' CLng throws if sub-item 7 is not numeric. Nothing in this method catches it.
-            Dim fileId As Int64 = CLng(MyServices2.MyForms.RestoreFormInstance.FileListView.SelectedItems(0).SubItems(7).Text)
-            PopulateServerList(estDossier, fileId, MyServices2.MyForms.RestoreFormInstance.VersionListView)
+            Dim fileId As Int64 = CLng(My.Forms.RestoreForm.FileListView.SelectedItems(0).SubItems(7).Text)
+            PopulateServerList(estDossier, fileId, My.Forms.RestoreForm.VersionListView)
 
             ' Afficher tous les éléments:
             '   Grille
-            MyServices2.MyForms.RestoreFormInstance.VersionListView.View = View.Details
+            My.Forms.RestoreForm.VersionListView.View = View.Details
             SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
         End Sub
 

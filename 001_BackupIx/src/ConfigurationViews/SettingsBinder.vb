@@ -156,7 +156,7 @@ Friend Module SettingsBinder
         My.Forms.MainForm.UseIeParametersCheckBox.Checked = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAEkARQBQAGEAcgBhAG0AZQB0AGUAcgBzAA=="))
         My.Forms.MainForm.ProxyNeededCheckBox.Checked = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AE4AZQBlAGQAZQBkAA=="))
         My.Forms.MainForm.ProxyUsernameTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAHIAbgBhAG0AZQA="))
-        My.Forms.MainForm.ProxyPasswordTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UARjIM4NmMD8SHRVKDFiVIBHSpHbVWGQXAJ="))
+        My.Forms.MainForm.ProxyPasswordTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAYQBzAHMAVwBvAHIAZAA="))
         My.Forms.MainForm.ProxyServerTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFMAZQByAHYAZQByAA=="))
         My.Forms.MainForm.ProxyDomainTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AEQAbwBtAGEAaQBuAA=="))
         My.Forms.MainForm.ProxyPortTextBox.Text = LibraryIx.SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAbwByAHQA"))
@@ -184,7 +184,7 @@ Friend Module SettingsBinder
         End If
 
         LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAHIAbgBhAG0AZQA="), My.Forms.MainForm.ProxyUsernameTextBox.Text)
-        LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UARjIM4NmMD8SHRVKDFiVIBHSpHbVWGQXAJ="), My.Forms.MainForm.ProxyPasswordTextBox.Text)
+        LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAYQBzAHMAVwBvAHIAZAA="), My.Forms.MainForm.ProxyPasswordTextBox.Text)
         LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFMAZQByAHYAZQByAA=="), My.Forms.MainForm.ProxyServerTextBox.Text)
         LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AEQAbwBtAGEAaQBuAA=="), My.Forms.MainForm.ProxyDomainTextBox.Text)
         LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAbwByAHQA"), My.Forms.MainForm.ProxyPortTextBox.Text)
@@ -426,6 +426,17 @@ Friend Module SettingsBinder
             End If
         Next
         FormatExclusionListGrid(My.Forms.MainForm.ExclusionListDataGridView)
+    End Sub
+
+    ''' <summary>
+    ''' Counterpart of LoadExclusionList: each row is written as "extension;description#".
+    ''' </summary>
+    Public Sub SaveExclusionListFromGrid()
+        Dim exclu As String = ""
+        For Each dgwRow As DataGridViewRow In My.Forms.MainForm.ExclusionListDataGridView.Rows
+            exclu &= dgwRow.Cells(0).Value & StringDecoder.DecodeBase64Unicode("OwA=") & dgwRow.Cells(1).Value & StringDecoder.DecodeBase64Unicode("IwA=")
+        Next
+        LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("RQB4AGMAbAB1AHMAaQBvAG4ATABpAHMAdAA="), exclu)
     End Sub
 
     Private Sub FormatExclusionListGrid(ByVal dgw As DataGridView)

@@ -32,6 +32,7 @@ Module TrashFormHelper
 
     '---------------------------------------------------------------------------
     Private Sub SetupListViewColumns(ByVal lv As ListView)
+        lv.Columns.Clear()
         lv.MultiSelect = False
         lv.BorderStyle = BorderStyle.Fixed3D
         lv.FullRowSelect = True
@@ -139,6 +140,22 @@ Module TrashFormHelper
             Return False
         End Try
     End Function
+
+    '---------------------------------------------------------------------------
+    ' restaure le fichier sélectionné de la corbeille, puis recharge la liste
+    Public Sub UndeleteSelectedFile(ByVal s As String)
+        Dim fileId As Long
+        Dim pathname As String = ""
+        If My.Forms.TrashForm.DeletedFileListView.SelectedItems.Count = 0 OrElse Not GetListViewItemInfo(My.Forms.TrashForm.DeletedFileListView.SelectedItems(0), fileId, pathname) Then
+            MsgBox(StringHelpers.StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAZgBpAGMAaABpAGUAcgA="), MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        ' As elsewhere, the server receives the file name encrypted with the passphrase and hex-encoded.
+        Dim bte() As Byte = LibraryIx.SymetricEncryption.encryptRijndaelWithPassPhrase(LibraryIx.UserInfos.GetComputerNamePassphrase(s), LibraryIx.Utilities.string2byte(pathname))
+        Dim rc As Integer = LibraryIx.WebServices.ServerUndeleteFile(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword, s, fileId, LibraryIx.Utilities.byte2hex(bte))
+        LoadDeletedFiles(s)
+        If rc <> 0 Then SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIABkAHUAIABmAGkAYwBoAGkAZQByAA=="))
+    End Sub
 
 End Module
 

@@ -19,7 +19,7 @@ Namespace My.Resources
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager(b.AAVRFaEya.AFSf63NaNnwaV("TABpAGIAcgBhAHIAeQBJAHgALgBSAGUAcwBvAHUAcgBjAGUAcwA="), GetType(Resources).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager(StringHelpers.StringDecoder.DecodeBase64Unicode("TABpAGIAcgBhAHIAeQBJAHgALgBSAGUAcwBvAHUAcgBjAGUAcwA="), GetType(Resources).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan

@@ -80,6 +80,13 @@ Namespace webservice.ServerBackupComplete
             Me.ServerBackupCompleteAsync(username, password, computername, filesSent, Nothing)
         End Sub
         
+        Public Overloads Sub ServerBackupCompleteAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal filesSent As String, ByVal userState As Object)
+            If (Me.ServerBackupCompleteOperationCompleted Is Nothing) Then
+                Me.ServerBackupCompleteOperationCompleted = AddressOf Me.OnServerBackupCompleteOperationCompleted
+            End If
+            Me.InvokeAsync("ServerBackupComplete", New Object() {username, password, computername, filesSent}, Me.ServerBackupCompleteOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerBackupCompleteOperationCompleted(ByVal arg As Object)
             ' This is the event's backing field. The event is raised only when a handler is
             ' attached.
@@ -108,6 +115,9 @@ Namespace webservice.ServerBackupComplete
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerBackupCompleteCompletedEventHandler(ByVal sender As Object, ByVal e As ServerBackupCompleteCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -140,6 +140,13 @@ Namespace webservice.ServerBlockReceive
             Me.ServerBlockReceiveAsync(username, passwordHash, computername, fileHashCode, versionId, blockNumber, Nothing)
         End Sub
         
+        Public Overloads Sub ServerBlockReceiveAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileHashCode As String, ByVal versionId As Long, ByVal blockNumber As Integer, ByVal userState As Object)
+            If (Me.ServerBlockReceiveOperationCompleted Is Nothing) Then
+                Me.ServerBlockReceiveOperationCompleted = AddressOf Me.OnServerBlockReceiveOperationCompleted
+            End If
+            Me.InvokeAsync("ServerBlockReceive", New Object() {username, passwordHash, computername, fileHashCode, versionId, blockNumber}, Me.ServerBlockReceiveOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerBlockReceiveOperationCompleted(ByVal arg As Object)
             ' The event's hidden backing field. It is Nothing when no handler is attached, and
             ' then nothing is raised.
@@ -168,6 +175,9 @@ Namespace webservice.ServerBlockReceive
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerBlockReceiveCompletedEventHandler(ByVal sender As Object, ByVal e As ServerBlockReceiveCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -86,6 +86,13 @@ Namespace webservice.ServerBlockTransfer
             Me.ServerBlockTransferAsync(username, password, computername, blockId, blockHashCodeBase64, hashCodeRIPEMD160Base64, compression, blockBase64, Nothing)
         End Sub
         
+        Public Overloads Sub ServerBlockTransferAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal blockId As Long, ByVal blockHashCodeBase64 As String, ByVal hashCodeRIPEMD160Base64 As String, ByVal compression As String, ByVal blockBase64 As String, ByVal userState As Object)
+            If (Me.ServerBlockTransferOperationCompleted Is Nothing) Then
+                Me.ServerBlockTransferOperationCompleted = AddressOf Me.OnServerBlockTransferOperationCompleted
+            End If
+            Me.InvokeAsync("ServerBlockTransfer", New Object() {username, password, computername, blockId, blockHashCodeBase64, hashCodeRIPEMD160Base64, compression, blockBase64}, Me.ServerBlockTransferOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerBlockTransferOperationCompleted(ByVal arg As Object)
             If (Not (Me.ServerBlockTransferCompletedEvent) Is Nothing) Then
                 Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
@@ -112,6 +119,9 @@ Namespace webservice.ServerBlockTransfer
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerBlockTransferCompletedEventHandler(ByVal sender As Object, ByVal e As ServerBlockTransferCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

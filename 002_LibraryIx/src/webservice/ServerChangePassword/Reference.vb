@@ -82,6 +82,13 @@ Namespace webservice.ServerChangePassword
             Me.ServerChangePasswordAsync(username, password, computername, newPassword, Nothing)
         End Sub
         
+        Public Overloads Sub ServerChangePasswordAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal newPassword As String, ByVal userState As Object)
+            If (Me.ServerChangePasswordOperationCompleted Is Nothing) Then
+                Me.ServerChangePasswordOperationCompleted = AddressOf Me.OnServerChangePasswordOperationCompleted
+            End If
+            Me.InvokeAsync("ServerChangePassword", New Object() {username, password, computername, newPassword}, Me.ServerChangePasswordOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerChangePasswordOperationCompleted(ByVal arg As Object)
             ' Nothing is raised when no handler is attached.
             If (Not (Me.ServerChangePasswordCompletedEvent) Is Nothing) Then
@@ -109,6 +116,9 @@ Namespace webservice.ServerChangePassword
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerChangePasswordCompletedEventHandler(ByVal sender As Object, ByVal e As ServerChangePasswordCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -79,6 +79,13 @@ Namespace webservice.ServerCheckPassphrase
             Me.ServerCheckPassphraseAsync(username, password, computerName, encryptedComputerName, Nothing)
         End Sub
         
+        Public Overloads Sub ServerCheckPassphraseAsync(ByVal username As String, ByVal password As String, ByVal computerName As String, ByVal encryptedComputerName As String, ByVal userState As Object)
+            If (Me.ServerCheckPassphraseOperationCompleted Is Nothing) Then
+                Me.ServerCheckPassphraseOperationCompleted = AddressOf Me.OnServerCheckPassphraseOperationCompleted
+            End If
+            Me.InvokeAsync("ServerCheckPassphrase", New Object() {username, password, computerName, encryptedComputerName}, Me.ServerCheckPassphraseOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerCheckPassphraseOperationCompleted(ByVal arg As Object)
             ' The event fires only when a handler is attached.
             If (Not (Me.ServerCheckPassphraseCompletedEvent) Is Nothing) Then
@@ -104,6 +111,30 @@ Namespace webservice.ServerCheckPassphrase
             End If
             Return false
         End Function
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerCheckPassphraseCompletedEventHandler(ByVal sender As Object, ByVal e As ServerCheckPassphraseCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class ServerCheckPassphraseCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+        
+        Private results() As Object
+        
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+        
+        Public ReadOnly Property Result() As Long
+            Get
+                Me.RaiseExceptionIfNecessary
+                Return CType(Me.results(0),Long)
+            End Get
+        End Property
     End Class
     
 End Namespace

@@ -74,13 +74,20 @@ Namespace webservice.ServerDeleteDir
         Public Function ServerDeleteDir(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal dirId As Long, ByVal dirName As String) As <System.Xml.Serialization.SoapElementAttribute("rc")> Integer
             ' Invoke looks up the operation by the name it is given, so that name must match this
             ' method. The argument order must match the parameter order here.
-            Dim results() As Object = Me.Invoke(Global.LibraryIx.Obfuscation.StringDecoder.Decode("UwStFJSZcdSnUFRFAQPhDCvFQNO6PFLCIOYuYMOK"), New Object() {username, passwordHash, computername, dirId, dirName})
+            Dim results() As Object = Me.Invoke(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARABlAGwAZQB0AGUARABpAHIA"), New Object() {username, passwordHash, computername, dirId, dirName})
             ' The single return part "rc" arrives as the first element of the results.
             Return CType(results(0),Integer)
         End Function
         
         Public Overloads Sub ServerDeleteDirAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal dirId As Long, ByVal dirName As String)
             Me.ServerDeleteDirAsync(username, passwordHash, computername, dirId, dirName, Nothing)
+        End Sub
+        
+        Public Overloads Sub ServerDeleteDirAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal dirId As Long, ByVal dirName As String, ByVal userState As Object)
+            If (Me.ServerDeleteDirOperationCompleted Is Nothing) Then
+                Me.ServerDeleteDirOperationCompleted = AddressOf Me.OnServerDeleteDirOperationCompleted
+            End If
+            Me.InvokeAsync(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARABlAGwAZQB0AGUARABpAHIA"), New Object() {username, passwordHash, computername, dirId, dirName}, Me.ServerDeleteDirOperationCompleted, userState)
         End Sub
         
         Private Sub OnServerDeleteDirOperationCompleted(ByVal state As Object)
@@ -104,12 +111,15 @@ Namespace webservice.ServerDeleteDir
             Dim wsUri As System.Uri = New System.Uri(url)
             ' Ports below 1024 never count as local, whatever the host.
             If ((wsUri.Port >= 1024)  _
-                        AndAlso (String.Compare(wsUri.Host, Global.LibraryIx.Obfuscation.StringDecoder.Decode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
+                        AndAlso (String.Compare(wsUri.Host, StringHelpers.StringDecoder.DecodeBase64Unicode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
                 Return true
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerDeleteDirCompletedEventHandler(ByVal sender As Object, ByVal e As ServerDeleteDirCompletedEventArgs)
     
     <CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

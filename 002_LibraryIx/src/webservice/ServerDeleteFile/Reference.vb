@@ -73,13 +73,20 @@ Namespace webservice.ServerDeleteFile
         Public Function ServerDeleteFile(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String) As <System.Xml.Serialization.SoapElementAttribute("rc")> Integer
             ' Invoke resolves the operation from the name passed in, which must be this method's
             ' name. The object array must follow the declared parameter order.
-            Dim results() As Object = Me.Invoke(Global.LibraryIx.Obfuscation.StringDecoder.Decode("UwTkULJZplJlLLIVCBSgJOaFRKZ7EWQEIzEmAXbUWUH="), New Object() {username, passwordHash, computername, fileId, fileName})
+            Dim results() As Object = Me.Invoke(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARABlAGwAZQB0AGUARgBpAGwAZQA="), New Object() {username, passwordHash, computername, fileId, fileName})
             ' The return part "rc" is the first results element.
             Return CType(results(0),Integer)
         End Function
         
         Public Overloads Sub ServerDeleteFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String)
             Me.ServerDeleteFileAsync(username, passwordHash, computername, fileId, fileName, Nothing)
+        End Sub
+        
+        Public Overloads Sub ServerDeleteFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String, ByVal userState As Object)
+            If (Me.ServerDeleteFileOperationCompleted Is Nothing) Then
+                Me.ServerDeleteFileOperationCompleted = AddressOf Me.OnServerDeleteFileOperationCompleted
+            End If
+            Me.InvokeAsync(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARABlAGwAZQB0AGUARgBpAGwAZQA="), New Object() {username, passwordHash, computername, fileId, fileName}, Me.ServerDeleteFileOperationCompleted, userState)
         End Sub
         
         Private Sub OnServerDeleteFileOperationCompleted(ByVal state As Object)
@@ -105,12 +112,15 @@ Namespace webservice.ServerDeleteFile
             Dim wsUri As System.Uri = New System.Uri(url)
             ' Only ports 1024 and up can count as local.
             If ((wsUri.Port >= 1024)  _
-                        AndAlso (String.Compare(wsUri.Host, Global.LibraryIx.Obfuscation.StringDecoder.Decode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
+                        AndAlso (String.Compare(wsUri.Host, StringHelpers.StringDecoder.DecodeBase64Unicode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
                 Return true
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerDeleteFileCompletedEventHandler(ByVal sender As Object, ByVal e As ServerDeleteFileCompletedEventArgs)
     
     <CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

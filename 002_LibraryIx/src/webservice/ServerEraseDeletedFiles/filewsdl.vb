@@ -71,13 +71,20 @@ Namespace webservice.ServerEraseDeletedFiles
         Public Function ServerEraseDeletedFiles(ByVal username As String, ByVal passwordHash As String, ByVal computername As String) As <System.Xml.Serialization.SoapElementAttribute("rc")> Integer
             ' Invoke needs this method's name to find the operation. The three arguments must stay
             ' in declared order.
-            Dim results() As Object = Me.Invoke(Global.LibraryIx.Obfuscation.StringDecoder.Decode("UwBlAHIAdgBlAHIARQByAGEAcwBlAEQAZQBsAGUAdABlAGQARgBpAGwAZQBzAA=="), New Object() {username, passwordHash, computername})
+            Dim results() As Object = Me.Invoke(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARQByAGEAcwBlAEQAZQBsAGUAdABlAGQARgBpAGwAZQBzAA=="), New Object() {username, passwordHash, computername})
             ' "rc" comes back as the first results element.
             Return CType(results(0),Integer)
         End Function
         
         Public Overloads Sub ServerEraseDeletedFilesAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String)
             Me.ServerEraseDeletedFilesAsync(username, passwordHash, computername, Nothing)
+        End Sub
+        
+        Public Overloads Sub ServerEraseDeletedFilesAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal userState As Object)
+            If (Me.ServerEraseDeletedFilesOperationCompleted Is Nothing) Then
+                Me.ServerEraseDeletedFilesOperationCompleted = AddressOf Me.OnServerEraseDeletedFilesOperationCompleted
+            End If
+            Me.InvokeAsync(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIARQByAGEAcwBlAEQAZQBsAGUAdABlAGQARgBpAGwAZQBzAA=="), New Object() {username, passwordHash, computername}, Me.ServerEraseDeletedFilesOperationCompleted, userState)
         End Sub
         
         Private Sub OnServerEraseDeletedFilesOperationCompleted(ByVal state As Object)
@@ -103,11 +110,14 @@ Namespace webservice.ServerEraseDeletedFiles
             Dim wsUri As System.Uri = New System.Uri(url)
             ' Ports below 1024 never count as local.
             If ((wsUri.Port >= 1024)  _
-                        AndAlso (String.Compare(wsUri.Host, Global.LibraryIx.Obfuscation.StringDecoder.Decode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
+                        AndAlso (String.Compare(wsUri.Host, StringHelpers.StringDecoder.DecodeBase64Unicode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
                 Return true
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerEraseDeletedFilesCompletedEventHandler(ByVal sender As Object, ByVal e As ServerEraseDeletedFilesCompletedEventArgs)
     
 End Namespace

@@ -142,6 +142,13 @@ Namespace webservice.ServerGetComputerInfo
             Me.ServerGetComputerInfoAsync(username, passwordHash, computername, Nothing)
         End Sub
         
+        Public Overloads Sub ServerGetComputerInfoAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal userState As Object)
+            If (Me.ServerGetComputerInfoOperationCompleted Is Nothing) Then
+                Me.ServerGetComputerInfoOperationCompleted = AddressOf Me.OnServerGetComputerInfoOperationCompleted
+            End If
+            Me.InvokeAsync("ServerGetComputerInfo", New Object() {username, passwordHash, computername}, Me.ServerGetComputerInfoOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerGetComputerInfoOperationCompleted(ByVal arg As Object)
             If (Not (Me.ServerGetComputerInfoCompletedEvent) Is Nothing) Then
                 Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
@@ -160,13 +167,16 @@ Namespace webservice.ServerGetComputerInfo
             End If
             Dim wsUri As System.Uri = New System.Uri(url)
             If (wsUri.Port >= 1024) Then
-                If (String.Compare(wsUri.Host, Global.LibraryIx.My.Resources.SaveIt.localHost, System.StringComparison.OrdinalIgnoreCase) = 0) Then
+                If (String.Compare(wsUri.Host, "localHost", System.StringComparison.OrdinalIgnoreCase) = 0) Then
                     Return true
                 End If
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerGetComputerInfoCompletedEventHandler(ByVal sender As Object, ByVal e As ServerGetComputerInfoCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -68,6 +68,13 @@ Namespace webservice.ServerInitialiseBackup
             Me.ServerInitialiseBackupAsync(username, password, computername, encryptedComputerName, Nothing)
         End Sub
         
+        Public Overloads Sub ServerInitialiseBackupAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal encryptedComputerName As String, ByVal userState As Object)
+            If (Me.ServerInitialiseBackupOperationCompleted Is Nothing) Then
+                Me.ServerInitialiseBackupOperationCompleted = AddressOf Me.OnServerInitialiseBackupOperationCompleted
+            End If
+            Me.InvokeAsync("ServerInitialiseBackup", New Object() {username, password, computername, encryptedComputerName}, Me.ServerInitialiseBackupOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerInitialiseBackupOperationCompleted(ByVal arg As Object)
             If (Not (Me.ServerInitialiseBackupCompletedEvent) Is Nothing) Then
                 Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
@@ -86,13 +93,16 @@ Namespace webservice.ServerInitialiseBackup
             End If
             Dim wsUri As System.Uri = New System.Uri(url)
             If (wsUri.Port >= 1024) Then
-                If (String.Compare(wsUri.Host, Global.LibraryIx.My.Resources.SaveIt.localHost, System.StringComparison.OrdinalIgnoreCase) = 0) Then
+                If (String.Compare(wsUri.Host, "localHost", System.StringComparison.OrdinalIgnoreCase) = 0) Then
                     Return true
                 End If
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerInitialiseBackupCompletedEventHandler(ByVal sender As Object, ByVal e As ServerInitialiseBackupCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -87,6 +87,13 @@ Namespace webservice.ServerInitialiseBlockTransfer
             Me.ServerInitialiseBlockTransferAsync(username, password, computername, versionId, fileVersionHashCodeBase64, blockLength, blockNumber, hashCodeSHA512Base64, hashCodeRIPEMD160Base64, encryption, Nothing)
         End Sub
         
+        Public Overloads Sub ServerInitialiseBlockTransferAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal versionId As Long, ByVal fileVersionHashCodeBase64 As String, ByVal blockLength As Integer, ByVal blockNumber As Integer, ByVal hashCodeSHA512Base64 As String, ByVal hashCodeRIPEMD160Base64 As String, ByVal encryption As String, ByVal userState As Object)
+            If (Me.ServerInitialiseBlockTransferOperationCompleted Is Nothing) Then
+                Me.ServerInitialiseBlockTransferOperationCompleted = AddressOf Me.OnServerInitialiseBlockTransferOperationCompleted
+            End If
+            Me.InvokeAsync("ServerInitialiseBlockTransfer", New Object() {username, password, computername, versionId, fileVersionHashCodeBase64, blockLength, blockNumber, hashCodeSHA512Base64, hashCodeRIPEMD160Base64, encryption}, Me.ServerInitialiseBlockTransferOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerInitialiseBlockTransferOperationCompleted(ByVal arg As Object)
             ' ServerInitialiseBlockTransferCompletedEvent is the event's hidden backing field.
             ' With no handler attached, no event arguments are built.
@@ -119,6 +126,9 @@ Namespace webservice.ServerInitialiseBlockTransfer
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerInitialiseBlockTransferCompletedEventHandler(ByVal sender As Object, ByVal e As ServerInitialiseBlockTransferCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _

@@ -87,6 +87,13 @@ Namespace webservice.ServerInitialiseFileTransfer
             Me.ServerInitialiseFileTransferAsync(username, password, computername, backupId, fileName, fileDir, fileLen, dateTimeModified, compressedFileLen, numberOfBlocks, fileHashCodeBase64, compression, encryption, Nothing)
         End Sub
         
+        Public Overloads Sub ServerInitialiseFileTransferAsync(ByVal username As String, ByVal password As String, ByVal computername As String, ByVal backupId As Long, ByVal fileName As String, ByVal fileDir As String, ByVal fileLen As Integer, ByVal dateTimeModified As String, ByVal compressedFileLen As Integer, ByVal numberOfBlocks As Integer, ByVal fileHashCodeBase64 As String, ByVal compression As String, ByVal encryption As String, ByVal userState As Object)
+            If (Me.ServerInitialiseFileTransferOperationCompleted Is Nothing) Then
+                Me.ServerInitialiseFileTransferOperationCompleted = AddressOf Me.OnServerInitialiseFileTransferOperationCompleted
+            End If
+            Me.InvokeAsync("ServerInitialiseFileTransfer", New Object() {username, password, computername, backupId, fileName, fileDir, fileLen, dateTimeModified, compressedFileLen, numberOfBlocks, fileHashCodeBase64, compression, encryption}, Me.ServerInitialiseFileTransferOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerInitialiseFileTransferOperationCompleted(ByVal arg As Object)
             ' ServerInitialiseFileTransferCompletedEvent is the hidden backing field of the event.
             ' Event arguments are built only when at least one handler is attached.
@@ -119,6 +126,9 @@ Namespace webservice.ServerInitialiseFileTransfer
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerInitialiseFileTransferCompletedEventHandler(ByVal sender As Object, ByVal e As ServerInitialiseFileTransferCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _

@@ -91,6 +91,13 @@ Namespace webservice.ServerListComputer
             Me.ServerListComputerAsync(username, password, Nothing)
         End Sub
         
+        Public Overloads Sub ServerListComputerAsync(ByVal username As String, ByVal password As String, ByVal userState As Object)
+            If (Me.ServerListComputerOperationCompleted Is Nothing) Then
+                Me.ServerListComputerOperationCompleted = AddressOf Me.OnServerListComputerOperationCompleted
+            End If
+            Me.InvokeAsync("ServerListComputer", New Object() {username, password}, Me.ServerListComputerOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerListComputerOperationCompleted(ByVal arg As Object)
             ' With no handler attached, the result, including any error, is dropped without
             ' notice.
@@ -124,6 +131,9 @@ Namespace webservice.ServerListComputer
         End Function
         
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerListComputerCompletedEventHandler(ByVal sender As Object, ByVal e As ServerListComputerCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _

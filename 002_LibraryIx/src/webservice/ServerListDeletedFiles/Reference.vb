@@ -210,6 +210,13 @@ Namespace webservice.ServerListDeletedFiles
             Me.ServerListDeletedFilesAsync(username, passwordHash, computername, Nothing)
         End Sub
         
+        Public Overloads Sub ServerListDeletedFilesAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal userState As Object)
+            If (Me.ServerListDeletedFilesOperationCompleted Is Nothing) Then
+                Me.ServerListDeletedFilesOperationCompleted = AddressOf Me.OnServerListDeletedFilesOperationCompleted
+            End If
+            Me.InvokeAsync("ServerListDeletedFiles", New Object() {username, passwordHash, computername}, Me.ServerListDeletedFilesOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerListDeletedFilesOperationCompleted(ByVal arg As Object)
             ' With no handler attached, the result and any error are dropped without notice.
             If (Not (Me.ServerListDeletedFilesCompletedEvent) Is Nothing) Then
@@ -241,6 +248,9 @@ Namespace webservice.ServerListDeletedFiles
         End Function
         
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerListDeletedFilesCompletedEventHandler(ByVal sender As Object, ByVal e As ServerListDeletedFilesCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _

@@ -82,6 +82,13 @@ Namespace webservice.ServerListDir
             Me.ServerListDirAsync(username, passwordHash, computername, Nothing)
         End Sub
         
+        Public Overloads Sub ServerListDirAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal userState As Object)
+            If (Me.ServerListDirOperationCompleted Is Nothing) Then
+                Me.ServerListDirOperationCompleted = AddressOf Me.OnServerListDirOperationCompleted
+            End If
+            Me.InvokeAsync("ServerListDir", New Object() {username, passwordHash, computername}, Me.ServerListDirOperationCompleted, userState)
+        End Sub
+        
         Private Overloads Sub OnServerListDirOperationCompleted(ByVal arg As Object)
             If (Not (Me.ServerListDirCompletedEvent) Is Nothing) Then
                 Dim invokeArgs As System.Web.Services.Protocols.InvokeCompletedEventArgs = CType(arg,System.Web.Services.Protocols.InvokeCompletedEventArgs)
@@ -106,6 +113,9 @@ Namespace webservice.ServerListDir
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerListDirCompletedEventHandler(ByVal sender As Object, ByVal e As ServerListDirCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -201,6 +201,13 @@ Namespace webservice.ServerListFiles
             Me.ServerListFilesAsync(username, passwordHash, computername, dirId, Nothing)
         End Sub
         
+        Public Overloads Sub ServerListFilesAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal dirId As Long, ByVal userState As Object)
+            If (Me.ServerListFilesOperationCompleted Is Nothing) Then
+                Me.ServerListFilesOperationCompleted = AddressOf Me.OnServerListFilesOperationCompleted
+            End If
+            Me.InvokeAsync("ServerListFiles", New Object() {username, passwordHash, computername, dirId}, Me.ServerListFilesOperationCompleted, userState)
+        End Sub
+        
         Private Overloads Sub OnServerListFilesOperationCompleted(ByVal arg As Object)
             ' Nothing is raised when no handler is attached, and the results are then discarded.
             If (Not (Me.ServerListFilesCompletedEvent) Is Nothing) Then
@@ -226,6 +233,9 @@ Namespace webservice.ServerListFiles
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerListFilesCompletedEventHandler(ByVal sender As Object, ByVal e As ServerListFilesCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

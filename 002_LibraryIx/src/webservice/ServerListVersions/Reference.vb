@@ -88,6 +88,13 @@ Namespace webservice.ServerListVersions
             ' Passes Nothing as the user state.
             Me.ServerListVersionsAsync(username, passwordHash, computername, fileId, Nothing)
         End Sub
+        
+        Public Overloads Sub ServerListVersionsAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal userState As Object)
+            If (Me.ServerListVersionsOperationCompleted Is Nothing) Then
+                Me.ServerListVersionsOperationCompleted = AddressOf Me.OnServerListVersionsOperationCompleted
+            End If
+            Me.InvokeAsync("ServerListVersions", New Object() {username, passwordHash, computername, fileId}, Me.ServerListVersionsOperationCompleted, userState)
+        End Sub
 
         Private Sub OnServerListVersionsOperationCompleted(ByVal arg As Object)
             ' With no handler attached, the completion and any error it carries are dropped.
@@ -122,6 +129,9 @@ Namespace webservice.ServerListVersions
         End Function
         
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerListVersionsCompletedEventHandler(ByVal sender As Object, ByVal e As ServerListVersionsCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -76,6 +76,13 @@ Namespace webservice.ServerProtectFile
             ' Passes Nothing as the user state.
             Me.ServerProtectFileAsync(username, passwordHash, computername, fileId, fileName, Nothing)
         End Sub
+        
+        Public Overloads Sub ServerProtectFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String, ByVal userState As Object)
+            If (Me.ServerProtectFileOperationCompleted Is Nothing) Then
+                Me.ServerProtectFileOperationCompleted = AddressOf Me.OnServerProtectFileOperationCompleted
+            End If
+            Me.InvokeAsync("ServerProtectFile", New Object() {username, passwordHash, computername, fileId, fileName}, Me.ServerProtectFileOperationCompleted, userState)
+        End Sub
 
         Private Sub OnServerProtectFileOperationCompleted(ByVal arg As Object)
             ' When no handler is attached, the result and any error are discarded.
@@ -109,6 +116,9 @@ Namespace webservice.ServerProtectFile
         End Function
         
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerProtectFileCompletedEventHandler(ByVal sender As Object, ByVal e As ServerProtectFileCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _

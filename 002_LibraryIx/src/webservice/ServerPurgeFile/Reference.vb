@@ -79,6 +79,13 @@ Namespace webservice.ServerPurgeFile
             Me.ServerPurgeFileAsync(username, passwordHash, computername, fileId, fileName, versionsToKeep, Nothing)
         End Sub
         
+        Public Overloads Sub ServerPurgeFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String, ByVal versionsToKeep As Integer, ByVal userState As Object)
+            If (Me.ServerPurgeFileOperationCompleted Is Nothing) Then
+                Me.ServerPurgeFileOperationCompleted = AddressOf Me.OnServerPurgeFileOperationCompleted
+            End If
+            Me.InvokeAsync("ServerPurgeFile", New Object() {username, passwordHash, computername, fileId, fileName, versionsToKeep}, Me.ServerPurgeFileOperationCompleted, userState)
+        End Sub
+        
         Private Overloads Sub OnServerPurgeFileOperationCompleted(ByVal arg As Object)
             ' If nobody handles the event, the completion is discarded.
             If (Not (Me.ServerPurgeFileCompletedEvent) Is Nothing) Then

@@ -83,6 +83,13 @@ Namespace webservice.ServerRegisterComputer
             Me.ServerRegisterComputerAsync(username, password, computerName, Nothing)
         End Sub
         
+        Public Overloads Sub ServerRegisterComputerAsync(ByVal username As String, ByVal password As String, ByVal computerName As String, ByVal userState As Object)
+            If (Me.ServerRegisterComputerOperationCompleted Is Nothing) Then
+                Me.ServerRegisterComputerOperationCompleted = AddressOf Me.OnServerRegisterComputerOperationCompleted
+            End If
+            Me.InvokeAsync("ServerRegisterComputer", New Object() {username, password, computerName}, Me.ServerRegisterComputerOperationCompleted, userState)
+        End Sub
+        
         Private Overloads Sub OnServerRegisterComputerOperationCompleted(ByVal arg As Object)
             ' With no handler attached, the completion is dropped.
             If (Not (Me.ServerRegisterComputerCompletedEvent) Is Nothing) Then

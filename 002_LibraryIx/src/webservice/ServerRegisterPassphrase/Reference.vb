@@ -77,6 +77,13 @@ Namespace webservice.ServerRegisterPassphrase
             Me.ServerRegisterPassphraseAsync(username, password, computerName, encryptedComputerName, Nothing)
         End Sub
         
+        Public Overloads Sub ServerRegisterPassphraseAsync(ByVal username As String, ByVal password As String, ByVal computerName As String, ByVal encryptedComputerName As String, ByVal userState As Object)
+            If (Me.ServerRegisterPassphraseOperationCompleted Is Nothing) Then
+                Me.ServerRegisterPassphraseOperationCompleted = AddressOf Me.OnServerRegisterPassphraseOperationCompleted
+            End If
+            Me.InvokeAsync("ServerRegisterPassphrase", New Object() {username, password, computerName, encryptedComputerName}, Me.ServerRegisterPassphraseOperationCompleted, userState)
+        End Sub
+        
         Private Overloads Sub OnServerRegisterPassphraseOperationCompleted(ByVal arg As Object)
             ' Nothing is raised when no handler is subscribed.
             If (Not (Me.ServerRegisterPassphraseCompletedEvent) Is Nothing) Then

@@ -75,7 +75,7 @@ Namespace webservice.ServerRegisterUserComputer
             ' The string passed to Invoke must equal this method's name, because Invoke looks up
             ' the SOAP attributes by that name; the array must list the arguments in their
             ' declared order.
-            Dim results() As Object = Me.Invoke(Global.b.AAVRFaEya.AFSf63NaNnwaV("UwBtTGHHzxUyMQFEXxTdNGyXwUGySYKPQJHnSYUFgdPdITLDMmKtXN6RwJR5GHHHARRaPM=="), New Object() {username, password, computerName, email})
+            Dim results() As Object = Me.Invoke(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByAA=="), New Object() {username, password, computerName, email})
             ' Element zero is the "rc" return element.
             Return CType(results(0),Long)
         End Function
@@ -83,6 +83,13 @@ Namespace webservice.ServerRegisterUserComputer
         '''<remarks/>
         Public Overloads Sub ServerRegisterUserComputerAsync(ByVal username As String, ByVal password As String, ByVal computerName As String, ByVal email As String)
             Me.ServerRegisterUserComputerAsync(username, password, computerName, email, Nothing)
+        End Sub
+        
+        Public Overloads Sub ServerRegisterUserComputerAsync(ByVal username As String, ByVal password As String, ByVal computerName As String, ByVal email As String, ByVal userState As Object)
+            If (Me.ServerRegisterUserComputerOperationCompleted Is Nothing) Then
+                Me.ServerRegisterUserComputerOperationCompleted = AddressOf Me.OnServerRegisterUserComputerOperationCompleted
+            End If
+            Me.InvokeAsync(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAUgBlAGcAaQBzAHQAZQByAFUAcwBlAHIAQwBvAG0AcAB1AHQAZQByAA=="), New Object() {username, password, computerName, email}, Me.ServerRegisterUserComputerOperationCompleted, userState)
         End Sub
         
         Private Overloads Sub OnServerRegisterUserComputerOperationCompleted(ByVal arg As Object)
@@ -108,12 +115,15 @@ Namespace webservice.ServerRegisterUserComputer
             ' above on the compared host counts as local, so port 80 returns False.
             Dim wsUri As System.Uri = New System.Uri(url)
             If ((wsUri.Port >= 1024)  _
-                        AndAlso (String.Compare(wsUri.Host, Global.b.AAVRFaEya.AFSf63NaNnwaV("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
+                        AndAlso (String.Compare(wsUri.Host, StringHelpers.StringDecoder.DecodeBase64Unicode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
                 Return true
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerRegisterUserComputerCompletedEventHandler(ByVal sender As Object, ByVal e As ServerRegisterUserComputerCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _

@@ -75,7 +75,7 @@ Namespace webservice.ServerUndeleteFile
             ' The string passed to Invoke must equal this method's name, because Invoke finds the
             ' SOAP attributes through it. The array order must match the declared parameters, with
             ' fileId as a Long.
-            Dim results() As Object = Me.Invoke(Global.b.AAVRFaEya.AFSf63NaNnwaV("UwBlAHIAdgBlAHIAVQBuAGQAZQBsAGUAdABlAEYAaQBsAGUA"), New Object() {username, passwordHash, computername, fileId, fileName})
+            Dim results() As Object = Me.Invoke(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAVQBuAGQAZQBsAGUAdABlAEYAaQBsAGUA"), New Object() {username, passwordHash, computername, fileId, fileName})
             ' The "rc" element is converted to Integer here, whereas registration returns Long.
             Return CType(results(0),Integer)
         End Function
@@ -83,6 +83,13 @@ Namespace webservice.ServerUndeleteFile
         '''<remarks/>
         Public Overloads Sub ServerUndeleteFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String)
             Me.ServerUndeleteFileAsync(username, passwordHash, computername, fileId, fileName, Nothing)
+        End Sub
+        
+        Public Overloads Sub ServerUndeleteFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String, ByVal userState As Object)
+            If (Me.ServerUndeleteFileOperationCompleted Is Nothing) Then
+                Me.ServerUndeleteFileOperationCompleted = AddressOf Me.OnServerUndeleteFileOperationCompleted
+            End If
+            Me.InvokeAsync(StringHelpers.StringDecoder.DecodeBase64Unicode("UwBlAHIAdgBlAHIAVQBuAGQAZQBsAGUAdABlAEYAaQBsAGUA"), New Object() {username, passwordHash, computername, fileId, fileName}, Me.ServerUndeleteFileOperationCompleted, userState)
         End Sub
         
         Private Overloads Sub OnServerUndeleteFileOperationCompleted(ByVal arg As Object)
@@ -107,12 +114,15 @@ Namespace webservice.ServerUndeleteFile
             ' such as 443, makes the result False even on the compared host.
             Dim wsUri As System.Uri = New System.Uri(url)
             If ((wsUri.Port >= 1024)  _
-                        AndAlso (String.Compare(wsUri.Host, Global.b.AAVRFaEya.AFSf63NaNnwaV("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
+                        AndAlso (String.Compare(wsUri.Host, StringHelpers.StringDecoder.DecodeBase64Unicode("bABvAGMAYQBsAEgAbwBzAHQA"), System.StringComparison.OrdinalIgnoreCase) = 0)) Then
                 Return true
             End If
             Return false
         End Function
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42")>  _
+    Public Delegate Sub ServerUndeleteFileCompletedEventHandler(ByVal sender As Object, ByVal e As ServerUndeleteFileCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.42"),  _

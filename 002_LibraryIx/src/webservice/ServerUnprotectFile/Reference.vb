@@ -79,6 +79,13 @@ Namespace webservice.ServerUnprotectFile
             Me.ServerUnprotectFileAsync(username, passwordHash, computername, fileId, fileName, Nothing)
         End Sub
         
+        Public Overloads Sub ServerUnprotectFileAsync(ByVal username As String, ByVal passwordHash As String, ByVal computername As String, ByVal fileId As Long, ByVal fileName As String, ByVal userState As Object)
+            If (Me.ServerUnprotectFileOperationCompleted Is Nothing) Then
+                Me.ServerUnprotectFileOperationCompleted = AddressOf Me.OnServerUnprotectFileOperationCompleted
+            End If
+            Me.InvokeAsync("ServerUnprotectFile", New Object() {username, passwordHash, computername, fileId, fileName}, Me.ServerUnprotectFileOperationCompleted, userState)
+        End Sub
+        
         Private Sub OnServerUnprotectFileOperationCompleted(ByVal arg As Object)
             ' With no handler attached, the result is dropped without building event args.
             If (Not (Me.ServerUnprotectFileCompletedEvent) Is Nothing) Then
