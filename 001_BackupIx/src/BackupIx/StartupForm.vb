@@ -25,7 +25,8 @@ Public Class StartupForm
     Private Sub RefreshTrayText()
         Dim trayText As String = ""
         If AppSettings.TryLoadConfiguration(trayText) Then
-            backupixNotifyIcon.Text = trayText
+            'A tray icon's text holds at most 63 characters
+            backupixNotifyIcon.Text = Strings.Left(trayText, 63)
         End If
     End Sub
 
