@@ -7,7 +7,8 @@ dotnet build BackupIx.sln -v q -nologo || exit 1
 export MONO_IOMAP=all
 account=${BACKUPIX_ACCOUNT:-demo:demo}
 mono stubs/BackupServer/bin/Debug/net48/BackupServer.exe 8089 "$account" > /tmp/backupix-server.log 2>&1 &
-trap 'kill $! 2>/dev/null' EXIT
+server=$!
+trap 'kill $server 2>/dev/null' EXIT
 [ -e "$HOME/.backupix/installed" ] || { mono stubs/Setup/bin/Debug/net48/Setup.exe && touch "$HOME/.backupix/installed"; }
 if [ -n "${DISPLAY:-}" ]; then
   mono 001_BackupIx/src/bin/Debug/net48/BackupIx.exe

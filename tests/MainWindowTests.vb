@@ -4,20 +4,14 @@ Imports InputValidation
 Imports LibraryIx
 
 ' The main window's jobs (issue 5) through SettingsBinder and the forms as MainForm joins them,
-' against the server stand-in on localhost:8089 (account testuser:testpass, see tests/run).
+' against the server stand-in (TestSupport's account).
 Public Class MainWindowTests
-    Private ReadOnly appDir As String = Path.Combine(Path.GetTempPath(), "backupix-mainwindow")
+    Private ReadOnly appDir As String
 
     Public Sub New()
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\BackupIx").Close()
-        SettingManager.InitialiseApplicationSettings()
-        Directory.CreateDirectory(appDir)
-        SettingManager.SetApplicationSetting("ApplicationPath", appDir)
-        SettingManager.SetApplicationSetting("TemporaryDir", appDir)
+        appDir = TestSupport.Prepare()
         SettingManager.SetApplicationSetting("BackupConfigurationComplete", "1")
-        UserInfos.SetLocalUsername("testuser")
-        UserInfos.SetLocalPassword("testpass")
-        WebServices.ServerRegisterComputer("testuser", "testpass")
+        SettingManager.SetApplicationSetting("BackupRequested", "0")
     End Sub
 
     Private Shared Function Main() As BackupIx.MainForm
@@ -67,13 +61,12 @@ Public Class MainWindowTests
             Assert.Equal("secret", Main.ProxyPasswordTextBox.Text)
             Assert.True(Main.ProxyNeededCheckBox.Checked)
             Assert.True(Main.ProxyServerTextBox.Enabled)
-            Assert.Equal("testuser", Main.UserNameTextBox.Text)
+            Assert.Equal(TestSupport.User, Main.UserNameTextBox.Text)
             Main.UseIeParametersCheckBox.Checked = True
             Assert.False(Main.ProxyNeededCheckBox.Enabled)
             Assert.False(Main.ProxyServerTextBox.Enabled)
         Finally
             SettingManager.SetApplicationSetting("ProxyNeeded", "0")
-            SettingManager.SetApplicationSetting("ProxyUseIEParameters", "1")
         End Try
     End Sub
 
@@ -111,52 +104,57 @@ Public Class MainWindowTests
         UserInfos.SetLocalUsername("someoneelse")
         Dim form As BackupIx.ChangeUsernameForm = Global.My.MyProject.Forms.ChangeUsernameForm
         form.Show()
-        form.UsernameTextBox.Text = "testuser"
+        form.UsernameTextBox.Text = TestSupport.User
         form.PasswordTextBox.Text = "wrong"
         Dim box As Timer = AnswerNextMsgBox(DialogResult.OK)
         form.ModifyButton.PerformClick()
         Assert.False(box.Enabled)
         Assert.Equal("someoneelse", UserInfos.GetLocalUsername())
-        form.PasswordTextBox.Text = "testpass"
+        form.PasswordTextBox.Text = TestSupport.Pass
         form.ModifyButton.PerformClick()
-        Assert.Equal("testuser", UserInfos.GetLocalUsername())
-        Assert.Equal("testuser", Main.UserNameTextBox.Text)
+        Assert.Equal(TestSupport.User, UserInfos.GetLocalUsername())
+        Assert.Equal(TestSupport.User, Main.UserNameTextBox.Text)
     End Sub
 
     <Fact>
     Public Sub PasswordIsChangedOnTheServerThenLocally()
         Dim form As BackupIx.ChangePasswordForm = Global.My.MyProject.Forms.ChangePasswordForm
         form.Show()
-        form.OldPasswordTextBox.Text = "testpass"
+        form.OldPasswordTextBox.Text = TestSupport.Pass
         form.NewPasswordTextBox.Text = "newpass1"
         form.ConfirmPasswordTextBox.Text = "newpass1"
         Try
             form.ModifyButton.PerformClick()
             Assert.Equal("newpass1", UserInfos.GetLocalPassword())
-            Assert.Equal(WebServices.ServerCheckUserReturnCode.Ok, WebServices.ServerCheckUser("testuser", "newpass1", ""))
+            Assert.Equal(WebServices.ServerCheckUserReturnCode.Ok, WebServices.ServerCheckUser(TestSupport.User, "newpass1", ""))
         Finally
-            WebServices.ServerChangePassword("testuser", "newpass1", "testpass")
+            WebServices.ServerChangePassword(TestSupport.User, "newpass1", TestSupport.Pass)
         End Try
     End Sub
 
     <Fact>
     Public Sub PassphraseIsRegisteredOnTheServerThenStored()
         Dim key As New String("k"c, UserInfos.passPhraseLength)
-        UserInfos.SetLocalPassphrase("")
-        Dim form As BackupIx.ChangePassphraseForm = Global.My.MyProject.Forms.ChangePassphraseForm
-        form.Show()
-        form.NewPassphraseTextBox.Text = "short"
-        Dim box As Timer = AnswerNextMsgBox(DialogResult.OK)
-        form.ModifyButton.PerformClick()
-        Assert.False(box.Enabled)
-        Assert.Equal("", UserInfos.GetLocalPassphrase())
-        form.NewPassphraseTextBox.Text = key
-        form.ModifyButton.PerformClick()
-        Assert.Equal(key, UserInfos.GetLocalPassphrase())
-        Assert.NotEqual("", Main.PassphraseStatusTextBox.Text)
-        ' The server now holds this computer's name encrypted with the key, as the restore checks it.
-        Dim encrypted As String = Utilities.byte2hex(SymetricEncryption.encryptRijndaelWithPassPhrase(key, Utilities.string2byte(Environment.MachineName)))
-        Assert.Equal(WebServices.ServerCheckPassphraseReturnCode.Ok, WebServices.ServerCheckPassphrase("testuser", "testpass", Environment.MachineName, encrypted))
+        Dim before As String = UserInfos.GetLocalPassphrase()
+        Try
+            UserInfos.SetLocalPassphrase("")
+            Dim form As BackupIx.ChangePassphraseForm = Global.My.MyProject.Forms.ChangePassphraseForm
+            form.Show()
+            form.NewPassphraseTextBox.Text = "short"
+            Dim box As Timer = AnswerNextMsgBox(DialogResult.OK)
+            form.ModifyButton.PerformClick()
+            Assert.False(box.Enabled)
+            Assert.Equal("", UserInfos.GetLocalPassphrase())
+            form.NewPassphraseTextBox.Text = key
+            form.ModifyButton.PerformClick()
+            Assert.Equal(key, UserInfos.GetLocalPassphrase())
+            Assert.NotEqual("", Main.PassphraseStatusTextBox.Text)
+            ' The server now holds this computer's name encrypted with the key, as the restore checks it.
+            Dim encrypted As String = Utilities.byte2hex(SymetricEncryption.encryptRijndaelWithPassPhrase(key, Utilities.string2byte(Environment.MachineName)))
+            Assert.Equal(WebServices.ServerCheckPassphraseReturnCode.Ok, WebServices.ServerCheckPassphrase(TestSupport.User, TestSupport.Pass, Environment.MachineName, encrypted))
+        Finally
+            UserInfos.SetLocalPassphrase(before)
+        End Try
     End Sub
 
     <Fact>

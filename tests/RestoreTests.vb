@@ -9,19 +9,14 @@ Imports LibraryIx
 ' files backed up by the library's example examples/BackupOneFile. Dialogs that would block
 ' (save/folder dialogs, InputBox, MsgBox) are left out: the steps behind them are called directly.
 Public Class RestoreTests
-    Private Const User As String = "testuser"
-    Private Const Pass As String = "testpass"
     Private Const Key As String = "0123456789abcdef0123456789abcdef"
     Private Shared ReadOnly Pc As String = Environment.MachineName
 
+    ' TestSupport's account and settings, with this computer's passphrase kept here and on the server.
     Shared Sub New()
-        UserInfos.SetLocalUsername(User)
-        UserInfos.SetLocalPassword(Pass)
+        TestSupport.Prepare()
         UserInfos.SetLocalPassphrase(Key)
-        SettingManager.SetApplicationSetting("BlockSize", 262144)
-        SettingManager.SetApplicationSetting("TemporaryDir", Path.GetTempPath())
-        WebServices.ServerRegisterComputer(User, Pass)
-        WebServices.ServerRegisterPassphrase(User, Pass, Pc, Utilities.byte2hex(SymetricEncryption.encryptRijndaelWithPassPhrase(Key, Utilities.string2byte(Pc))))
+        WebServices.ServerRegisterPassphrase(TestSupport.User, TestSupport.Pass, Pc, Utilities.byte2hex(SymetricEncryption.encryptRijndaelWithPassPhrase(Key, Utilities.string2byte(Pc))))
         ' Mono writes registry changes to disk about 3 s later; the example reads them from there.
         Threading.Thread.Sleep(4000)
     End Sub
@@ -108,7 +103,7 @@ Public Class RestoreTests
         Assert.Equal(StringHelpers.StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGMAbwBuAHQAaQBlAG4AdAAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACwAIABpAGwAIABuAGUAIABwAGUAdQB0ACAAcABhAHMAIADqAHQAcgBlACAAcwB1AHAAcAByAGkAbQDpAA=="), f.RestoreFormToolStripStatusLabel.Text)
         SelectFile(f)
         ChangeSelectedFileStatus(Pc, "D")
-        Assert.True(WebServices.ServerEraseDeletedFiles(User, Pass))
+        Assert.True(WebServices.ServerEraseDeletedFiles(TestSupport.User, TestSupport.Pass))
         DeleteRemoteDirectory(Pc)
         Assert.Equal("DELETED", node.Name)
     End Sub

@@ -31,8 +31,8 @@ Partial Class DirectoryEditForm
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Text = StringDecoder.DecodeBase64Unicode("UgDpAHAAZQByAHQAbwBpAHIAZQAgADoA")
-        Me.DirectoryNameTextBox.Location = New System.Drawing.Point(200, 12)
-        Me.DirectoryNameTextBox.Size = New System.Drawing.Size(190, 20)
+        Me.DirectoryNameTextBox.Location = New System.Drawing.Point(220, 12)
+        Me.DirectoryNameTextBox.Size = New System.Drawing.Size(170, 20)
         Me.DirectoryNameTextBox.ReadOnly = True
         Me.BrowseButton.Location = New System.Drawing.Point(396, 11)
         Me.BrowseButton.Size = New System.Drawing.Size(84, 23)
@@ -43,7 +43,7 @@ Partial Class DirectoryEditForm
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(12, 73)
         Me.Label2.Text = StringDecoder.DecodeBase64Unicode("TgBvAG0AYgByAGUAIABkAGUAIAB2AGUAcgBzAGkAbwBuAHMAIADgACAAYwBvAG4AcwBlAHIAdgBlAHIAIAA6AA==")
-        Me.VersionsTextBox.Location = New System.Drawing.Point(200, 70)
+        Me.VersionsTextBox.Location = New System.Drawing.Point(220, 70)
         Me.VersionsTextBox.Size = New System.Drawing.Size(60, 20)
         Me.ModifyButton.Location = New System.Drawing.Point(250, 105)
         Me.ModifyButton.Size = New System.Drawing.Size(110, 23)

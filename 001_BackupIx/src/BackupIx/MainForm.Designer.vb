@@ -487,6 +487,10 @@ Partial Class MainForm
         Me.DirectoryListDataGridView.Location = New System.Drawing.Point(10, 20)
         Me.DirectoryListDataGridView.Size = New System.Drawing.Size(710, 240)
         Me.DirectoryListDataGridView.ReadOnly = True
+        ' The rows carry their text colours, which the styles set when the list loads leave empty.
+        Me.DirectoryListDataGridView.RowsDefaultCellStyle.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.DirectoryListDataGridView.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        Me.DirectoryListDataGridView.RowsDefaultCellStyle.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         Me.DirectoryName.Name = StringDecoder.DecodeBase64Unicode("RABpAHIAZQBjAHQAbwByAHkATgBhAG0AZQA=")
         Me.IncludeSubDirectories.Name = StringDecoder.DecodeBase64Unicode("SQBuAGMAbAB1AGQAZQBTAHUAYgBEAGkAcgBlAGMAdABvAHIAaQBlAHMA")
         Me.Versions.Name = StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAA==")
@@ -513,6 +517,10 @@ Partial Class MainForm
         Me.ExclusionListDataGridView.Location = New System.Drawing.Point(10, 20)
         Me.ExclusionListDataGridView.Size = New System.Drawing.Size(710, 240)
         Me.ExclusionListDataGridView.ReadOnly = True
+        ' The rows carry their text colours, which the styles set when the list loads leave empty.
+        Me.ExclusionListDataGridView.RowsDefaultCellStyle.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ExclusionListDataGridView.RowsDefaultCellStyle.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        Me.ExclusionListDataGridView.RowsDefaultCellStyle.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         Me.ExclusionName.Name = StringDecoder.DecodeBase64Unicode("RQB4AGMAbAB1AHMAaQBvAG4ATgBhAG0AZQA=")
         Me.ExclusionDescription.Name = StringDecoder.DecodeBase64Unicode("RQB4AGMAbAB1AHMAaQBvAG4ARABlAHMAYwByAGkAcAB0AGkAbwBuAA==")
         Me.AddExclusionButton.Location = New System.Drawing.Point(10, 266)
