@@ -24,13 +24,16 @@ Public Class LibraryTests
     End Function
 
     ' Backs up content as L\folder\name the way the backup service does: gzip, blocks of 128 bytes
-    ' (encrypted with the computer's passphrase when asked), MD5 as RestoreEngine checks it.
-    Private Function Upload(ByVal folder As String, ByVal name As String, ByVal content As Byte(), ByVal encrypt As Boolean, ByRef hash As String, ByRef blocks As Integer) As Long
+    ' (encrypted with the computer's passphrase when asked), MD5 as RestoreEngine checks it (of
+    ' hashedContent when given, as a damaged backup would declare it).
+    Private Function Upload(ByVal folder As String, ByVal name As String, ByVal content As Byte(), ByVal encrypt As Boolean, ByRef hash As String, ByRef blocks As Integer, Optional ByVal hashedContent As Byte() = Nothing) As Long
         UserInfos.SetLocalPassphrase(Key)
+        ' Other tests change this computer's passphrase on the server: this one's first
+        ServerRegisterPassphrase(User, Pass, pc, EncryptedName(Key))
         File.WriteAllBytes(Path.Combine(dir, "up"), content)
         Assert.True(Utilities.CompressFile(Path.Combine(dir, "up"), Path.Combine(dir, "up.gz")))
         Dim gz As Byte() = File.ReadAllBytes(Path.Combine(dir, "up.gz"))
-        Dim hex As Byte() = Text.Encoding.ASCII.GetBytes(Utilities.byte2hex(MD5.Create().ComputeHash(content)))
+        Dim hex As Byte() = Text.Encoding.ASCII.GetBytes(Utilities.byte2hex(MD5.Create().ComputeHash(If(hashedContent, content))))
         Dim encryption As String = If(encrypt, "RIJND", "NONE")
         hash = Convert.ToBase64String(hex)
         blocks = (gz.Length + 127) \ 128
@@ -249,17 +252,17 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub RestoreEngineRebuildsFromBlocksAndRefusesAWrongMd5()
-        For Each encrypt As Boolean In {True, False}
-            Dim content As Byte() = RandomBytes(1000), name As String = "restaure" & encrypt.ToString(), engine As New RestoreEngine
-            engine.serverVersionId = Upload(Guid.NewGuid().ToString("N"), name, content, encrypt, engine.fileVersionHash, engine.numberOfBlocks)
-            engine.fileDir = dir
-            engine.fileName = name
-            engine.compression = "GZIP"
-            Assert.True(engine.RestoreFile(pc))
-            Assert.Equal(content, File.ReadAllBytes(Path.Combine(dir, name)))
-            engine.fileVersionHash = Convert.ToBase64String(Text.Encoding.ASCII.GetBytes(New String("0"c, 32)))
-            Assert.False(engine.RestoreFile(pc))
-            Assert.False(File.Exists(Path.Combine(dir, name)))
+        For Each damaged As Boolean In {False, True}
+            For Each encrypt As Boolean In {True, False}
+                Dim content As Byte() = RandomBytes(1000), name As String = "restaure" & encrypt.ToString(), engine As New RestoreEngine
+                engine.serverVersionId = Upload(Guid.NewGuid().ToString("N"), name, content, encrypt, engine.fileVersionHash, engine.numberOfBlocks, If(damaged, RandomBytes(10), Nothing))
+                engine.fileDir = dir
+                engine.fileName = name
+                engine.compression = "GZIP"
+                File.Delete(Path.Combine(dir, name))
+                Assert.Equal(Not damaged, CBool(engine.RestoreFile(pc)))
+                Assert.Equal(Not damaged, File.Exists(Path.Combine(dir, name)) AndAlso File.ReadAllBytes(Path.Combine(dir, name)).SequenceEqual(content))
+            Next
         Next
     End Sub
 

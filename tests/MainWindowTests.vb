@@ -179,6 +179,9 @@ Public Class MainWindowTests
     <Fact>
     Public Sub NextBackupIsTodaysSlotUntilABackupStartedAfterIt()
         SettingManager.SetApplicationSetting("DaillyBackupStart", New DateTime(2001, 1, 10, 0, 0, 0).ToString())
+        ' Never backed up yet: today's slot, already passed, is still the next one.
+        SettingManager.SetApplicationSetting("LastBackupStart", "")
+        Assert.Equal(Today, ScheduleWindow.GetNextScheduledDate())
         SettingManager.SetApplicationSetting("LastBackupStart", Now.AddDays(-1).ToString())
         Assert.Equal(Today, ScheduleWindow.GetNextScheduledDate())
         SettingManager.SetApplicationSetting("LastBackupStart", Now.ToString())

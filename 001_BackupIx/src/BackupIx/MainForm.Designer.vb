@@ -316,9 +316,9 @@ Partial Class MainForm
         Me.Label41.AutoSize = True
         Me.Label41.Location = New System.Drawing.Point(10, 25)
         Me.Label41.Text = StringDecoder.DecodeBase64Unicode("UAByAOkAdgB1AGUAIABsAGUAIAA6AA==")
-        Me.NextBackupTextBox.Location = New System.Drawing.Point(150, 22)
+        Me.NextBackupTextBox.Location = New System.Drawing.Point(90, 22)
         Me.NextBackupTextBox.ReadOnly = True
-        Me.NextBackupTextBox.Size = New System.Drawing.Size(195, 20)
+        Me.NextBackupTextBox.Size = New System.Drawing.Size(260, 20)
         Me.GroupBox1.Controls.Add(Me.Label7)
         Me.GroupBox1.Controls.Add(Me.ServerTotalFileVolumeTextBox)
         Me.GroupBox1.Controls.Add(Me.Label8)

@@ -8,7 +8,7 @@ Friend Module ScheduleWindow
 
     ''' <summary>
     ''' True only when today's slot has arrived and the last recorded start is at or after it. A
-    ''' setting that cannot be parsed as a date throws here, because there is no Try.
+    ''' backup never started (no date yet) has not reached it.
     ''' </summary>
     Public Function IsStartTimeReached() As Boolean
 
@@ -17,7 +17,7 @@ Friend Module ScheduleWindow
             Return False
         End If
 
-        If CDate(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("TABhAHMAdABCAGEAYwBrAHUAcABTAHQAYQByAHQA"))) < dtCurr Then
+        If SettingManager.GetApplicationSettingDate(StringDecoder.DecodeBase64Unicode("TABhAHMAdABCAGEAYwBrAHUAcABTAHQAYQByAHQA")) < dtCurr Then
             Return False
         End If
 
