@@ -71,7 +71,7 @@ Public Class FirstRunTests
     <Fact>
     Public Sub AccountAndComputerAnswersThatRegistrationRestsOn()
         TestSupport.Prepare()
-        Assert.Equal("x", CInt(WebServices.ServerCheckUserComputer(NewAccount(), TestSupport.Pass)) & "")
+        Assert.NotEqual(WebServices.ServerCheckUserReturnCode.Ok, WebServices.ServerCheckUser(TestSupport.User, "faux", ""))
         Assert.Equal(WebServices.ServerCheckUserComputerReturnCode.YES, WebServices.ServerCheckUserComputer(NewAccount(), TestSupport.Pass))
         Assert.Equal(WebServices.ServerCheckUserComputerReturnCode.NO, WebServices.ServerCheckUserComputer(TestSupport.User, TestSupport.Pass))
         Dim other = WebServices.ServerCheckUserComputer(TestSupport.User, "faux")
