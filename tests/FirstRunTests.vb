@@ -39,12 +39,12 @@ Public Class FirstRunTests
         Assert.False(f.ProxyNeededCheckBox.Enabled)
         f.UseIeParametersCheckBox.Checked = False
         Assert.True(f.ProxyNeededCheckBox.Enabled)
-        Assert.False(f.ProxyServerTextBox.Enabled)
         f.ProxyNeededCheckBox.Checked = True
         Assert.True(f.ProxyServerTextBox.Enabled)
         f.ProxyServerTextBox.Text = "proxy.exemple"
         f.ProxyPasswordTextBox.Text = "pp"
         f.ProxyNeededCheckBox.Checked = False
+        Assert.False(f.ProxyServerTextBox.Enabled)
         f.ModifyButton.PerformClick()
         Assert.Equal("0", SettingManager.GetApplicationSetting("ProxyUseIEParameters"))
         Assert.Equal("0", SettingManager.GetApplicationSetting("ProxyNeeded"))

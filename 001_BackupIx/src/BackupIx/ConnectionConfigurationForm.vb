@@ -15,18 +15,27 @@ Public Class ConnectionConfigurationForm
         ProxyServerTextBox.Text = SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFMAZQByAHYAZQByAA=="))
         ProxyDomainTextBox.Text = SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AEQAbwBtAGEAaQBuAA=="))
         ProxyPortTextBox.Text = SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAbwByAHQA"))
-        SetProxyControlsEnabled()
+        ProxyNeededCheckBox_CheckedChanged(Nothing, Nothing)
+        UseIeParametersCheckBox_CheckedChanged(Nothing, Nothing)
     End Sub
 
-    ' The proxy fields need ProxyNeeded, and the IE parameters disable them all with ProxyNeeded.
-    Private Sub SetProxyControlsEnabled() Handles UseIeParametersCheckBox.CheckedChanged, ProxyNeededCheckBox.CheckedChanged
-        Dim fieldsEnabled As Boolean = ProxyNeededCheckBox.Checked And Not UseIeParametersCheckBox.Checked
+    ' The Connection tab's rules (SettingsBinder): ProxyNeeded enables the proxy fields; the IE
+    ' parameters disable or enable them all with ProxyNeeded, and are applied last on load.
+    Private Sub ProxyNeededCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProxyNeededCheckBox.CheckedChanged
+        SetProxyFieldsEnabled(ProxyNeededCheckBox.Checked)
+    End Sub
+
+    Private Sub UseIeParametersCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UseIeParametersCheckBox.CheckedChanged
         ProxyNeededCheckBox.Enabled = Not UseIeParametersCheckBox.Checked
-        ProxyUsernameTextBox.Enabled = fieldsEnabled
-        ProxyPasswordTextBox.Enabled = fieldsEnabled
-        ProxyServerTextBox.Enabled = fieldsEnabled
-        ProxyDomainTextBox.Enabled = fieldsEnabled
-        ProxyPortTextBox.Enabled = fieldsEnabled
+        SetProxyFieldsEnabled(Not UseIeParametersCheckBox.Checked)
+    End Sub
+
+    Private Sub SetProxyFieldsEnabled(ByVal enabled As Boolean)
+        ProxyUsernameTextBox.Enabled = enabled
+        ProxyPasswordTextBox.Enabled = enabled
+        ProxyServerTextBox.Enabled = enabled
+        ProxyDomainTextBox.Enabled = enabled
+        ProxyPortTextBox.Enabled = enabled
     End Sub
 
     Private Sub ModifyButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ModifyButton.Click
