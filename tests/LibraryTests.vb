@@ -25,20 +25,21 @@ Public Class LibraryTests
 
     ' Backs up content as L\folder\name the way the backup service does: gzip, blocks of 128 bytes
     ' (encrypted with the computer's passphrase when asked), MD5 as RestoreEngine checks it (of
-    ' hashedContent when given, as a damaged backup would declare it).
-    Private Function Upload(ByVal folder As String, ByVal name As String, ByVal content As Byte(), ByVal encrypt As Boolean, ByRef hash As String, ByRef blocks As Integer, Optional ByVal hashedContent As Byte() = Nothing) As Long
+    ' hashedContent when given, as a damaged backup would declare it); with compression "NONE" the
+    ' content is stored as it is.
+    Private Function Upload(ByVal folder As String, ByVal name As String, ByVal content As Byte(), ByVal encrypt As Boolean, ByRef hash As String, ByRef blocks As Integer, Optional ByVal hashedContent As Byte() = Nothing, Optional ByVal compression As String = "GZIP") As Long
         UserInfos.SetLocalPassphrase(Key)
         ' Other tests change this computer's passphrase on the server: this one's first
         ServerRegisterPassphrase(User, Pass, pc, EncryptedName(Key))
         File.WriteAllBytes(Path.Combine(dir, "up"), content)
         Assert.True(Utilities.CompressFile(Path.Combine(dir, "up"), Path.Combine(dir, "up.gz")))
-        Dim gz As Byte() = File.ReadAllBytes(Path.Combine(dir, "up.gz"))
+        Dim gz As Byte() = If(compression = "GZIP", File.ReadAllBytes(Path.Combine(dir, "up.gz")), content)
         Dim hex As Byte() = Text.Encoding.ASCII.GetBytes(Utilities.byte2hex(MD5.Create().ComputeHash(If(hashedContent, content))))
         Dim encryption As String = If(encrypt, "RIJND", "NONE")
         hash = Convert.ToBase64String(hex)
         blocks = (gz.Length + 127) \ 128
         Dim backupId As Long = New webservice.ServerInitialiseBackup.filewsdl().ServerInitialiseBackup(User, Pass, pc, EncryptedName(Key))
-        Dim versionId As Long = New webservice.ServerInitialiseFileTransfer.filewsdl().ServerInitialiseFileTransfer(User, Pass, pc, backupId, name, "L\" & folder, content.Length, "2024-01-01 10:00:00", gz.Length, blocks, hash, "GZIP", encryption)
+        Dim versionId As Long = New webservice.ServerInitialiseFileTransfer.filewsdl().ServerInitialiseFileTransfer(User, Pass, pc, backupId, name, "L\" & folder, content.Length, "2024-01-01 10:00:00", gz.Length, blocks, hash, compression, encryption)
         For i As Integer = 1 To blocks
             Dim block As Byte() = gz.Skip((i - 1) * 128).Take(128).ToArray()
             If encrypt Then block = SymetricEncryption.encryptRijndaelWithPassPhrase(Key, block)
@@ -210,7 +211,7 @@ Public Class LibraryTests
         Assert.Equal(ServerDeleteFileReturnCode.Ok, ServerDeleteFile(User, Pass, pc, fileId, name))
         Assert.Equal(ServerDeleteDirReturnCode.ServerErrorDirHasFiles, ServerDeleteDir(User, Pass, sub1.dirId, folder))
         Assert.Equal(ServerDeleteDirReturnCode.ServerErrorDirHasFolders, ServerDeleteDir(User, Pass, top.dirId, "L"))
-        Assert.True(ServerEraseDeletedFiles(User, Pass))
+        Assert.True(ServerEraseDeletedFiles(User, Pass, pc))
         Assert.Equal(ServerDeleteDirReturnCode.Ok, ServerDeleteDir(User, Pass, sub1.dirId, folder))
     End Sub
 
@@ -264,6 +265,27 @@ Public Class LibraryTests
                 Assert.Equal(Not damaged, File.Exists(Path.Combine(dir, name)) AndAlso File.ReadAllBytes(Path.Combine(dir, name)).SequenceEqual(content))
             Next
         Next
+    End Sub
+
+    <Fact>
+    Public Sub RestoreEngineReplacesTheLocalFileWithAnUncompressedVersion()
+        Dim content As Byte() = RandomBytes(300), engine As New RestoreEngine With {.fileDir = dir, .fileName = "stocke", .compression = "NONE"}
+        engine.serverVersionId = Upload(Guid.NewGuid().ToString("N"), engine.fileName, content, True, engine.fileVersionHash, engine.numberOfBlocks, compression:="NONE")
+        File.WriteAllBytes(Path.Combine(dir, engine.fileName), {1, 2})
+        Assert.True(CBool(engine.RestoreFile(pc)))
+        Assert.Equal(content, File.ReadAllBytes(Path.Combine(dir, engine.fileName)))
+    End Sub
+
+    <Fact>
+    Public Sub RestoreEngineRestoresAgainOnceABlockMissingBeforeComesBack()
+        Dim content As Byte() = RandomBytes(1000), hash As String = "", engine As New RestoreEngine With {.fileDir = dir, .fileName = "reprise", .compression = "GZIP"}
+        engine.serverVersionId = Upload(Guid.NewGuid().ToString("N"), engine.fileName, content, True, hash, engine.numberOfBlocks)
+        ' Under a hash the server does not know, no block comes back
+        engine.fileVersionHash = Convert.ToBase64String(New Byte(31) {})
+        Assert.False(CBool(engine.RestoreFile(pc)))
+        engine.fileVersionHash = hash
+        Assert.True(CBool(engine.RestoreFile(pc)))
+        Assert.Equal(content, File.ReadAllBytes(Path.Combine(dir, engine.fileName)))
     End Sub
 
 End Class

@@ -20,7 +20,7 @@ Public Class MainWindowTests
 
     ' Answers the next message box from a timer that runs inside its modal loop; the timer is
     ' stopped once it has answered one.
-    Private Shared Function AnswerNextMsgBox(ByVal answer As DialogResult) As Timer
+    Friend Shared Function AnswerNextMsgBox(ByVal answer As DialogResult) As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
@@ -174,6 +174,31 @@ Public Class MainWindowTests
         Assert.Equal("21:45", Main.StartTimePicker.Value.ToString("HH:mm"))
         Assert.Equal(7D, Main.OldBackupDelayTextBox.Value)
         Assert.True(Main.ShutdownCheckBox.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleEditsStayAcrossFocusMovesAndAreSavedWhenTheTabIsLeft()
+        SettingManager.SetApplicationSetting("AutomaticBackup", "0")
+        SettingManager.SetApplicationSetting("ShutdownAfterBackup", "0")
+        Global.My.MyProject.Forms.MainForm = Nothing
+        Dim form As BackupIx.MainForm = Main()
+        form.Show()
+        form.MainTabs.SelectedTab = form.SchedulerTab
+        ' Automatic backup off: the schedule controls follow the box from the first load
+        Assert.False(form.StartTimePicker.Enabled)
+        form.AutomaticBackupCheckBox.Checked = True
+        form.StartTimePicker.Value = New DateTime(2001, 1, 10, 7, 45, 0)
+        form.DebugModeCheckBox.Focus()
+        form.ShutdownCheckBox.Focus()
+        form.ShutdownCheckBox.Checked = True
+        form.DebugModeCheckBox.Focus()
+        Application.DoEvents()
+        Assert.Equal("07:45", form.StartTimePicker.Value.ToString("HH:mm"))
+        Assert.True(form.ShutdownCheckBox.Checked)
+        form.MainTabs.SelectedTab = form.LogTab
+        Assert.Equal("1", SettingManager.GetApplicationSetting("ShutdownAfterBackup"))
+        Assert.Equal("07:45", SettingManager.GetApplicationSettingDate("DaillyBackupStart").ToString("HH:mm"))
+        form.Close()
     End Sub
 
     <Fact>

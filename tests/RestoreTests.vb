@@ -96,6 +96,31 @@ Public Class RestoreTests
     End Sub
 
     <Fact>
+    Public Sub EmptyingTheTrashErasesOnlyTheChosenComputersTrash()
+        ' A second computer of the account, its key known here, with a deleted file of its own
+        Const Other As String = "AUTREPC"
+        Dim hex As Func(Of String, String) = Function(t) Utilities.byte2hex(SymetricEncryption.encryptRijndaelWithPassPhrase(Key, Utilities.string2byte(t)))
+        Call New webservice.ServerRegisterComputer.filewsdl().ServerRegisterComputer(TestSupport.User, TestSupport.Pass, Other)
+        Call New ComputerListManager().SetComputerPassphrase(Other, Key)
+        Dim backupId As Long = New webservice.ServerInitialiseBackup.filewsdl().ServerInitialiseBackup(TestSupport.User, TestSupport.Pass, Other, hex(Other))
+        Call New webservice.ServerInitialiseFileTransfer.filewsdl().ServerInitialiseFileTransfer(TestSupport.User, TestSupport.Pass, Other, backupId, hex("g.txt"), hex("d"), 1, "2024-01-01 10:00:00", 1, 0, "", "NONE", "NONE")
+        Dim folder As webservice.ServerListDir.Directory = WebServices.ServerListDir(TestSupport.User, TestSupport.Pass, Other).Single()
+        Dim fileId As Long = WebServices.ServerListFiles(TestSupport.User, TestSupport.Pass, Other, folder.dirId).Single().fileId
+        WebServices.ServerDeleteFile(TestSupport.User, TestSupport.Pass, Other, fileId, hex("g.txt"))
+        ' and one of this computer's
+        Dim f As RestoreForm = OpenFolder(Upload({3}))
+        SelectFile(f)
+        ChangeSelectedFileStatus(Pc, "D")
+
+        f.ComputerNameComboBox.SelectedItem = Other
+        Dim box As Timer = MainWindowTests.AnswerNextMsgBox(DialogResult.OK)
+        Assert.True(ConfirmAndEraseDeletedFiles())
+        Assert.False(box.Enabled)
+        Assert.Empty(WebServices.ServerListDeletedFiles(TestSupport.User, TestSupport.Pass, Other))
+        Assert.NotEmpty(WebServices.ServerListDeletedFiles(TestSupport.User, TestSupport.Pass, Pc))
+    End Sub
+
+    <Fact>
     Public Sub DeletesAFolderOnlyOnceItHoldsNoFile()
         Dim f As RestoreForm = OpenFolder(Upload({5}))
         Dim node As TreeNode = f.DirTreeView.SelectedNode
@@ -103,7 +128,7 @@ Public Class RestoreTests
         Assert.Equal(StringHelpers.StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGMAbwBuAHQAaQBlAG4AdAAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACwAIABpAGwAIABuAGUAIABwAGUAdQB0ACAAcABhAHMAIADqAHQAcgBlACAAcwB1AHAAcAByAGkAbQDpAA=="), f.RestoreFormToolStripStatusLabel.Text)
         SelectFile(f)
         ChangeSelectedFileStatus(Pc, "D")
-        Assert.True(WebServices.ServerEraseDeletedFiles(TestSupport.User, TestSupport.Pass))
+        Assert.True(WebServices.ServerEraseDeletedFiles(TestSupport.User, TestSupport.Pass, Pc))
         DeleteRemoteDirectory(Pc)
         Assert.Equal("DELETED", node.Name)
     End Sub

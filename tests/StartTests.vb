@@ -22,7 +22,18 @@ Public Class StartTests
         startup = New BackupIx.StartupForm()
         startup.Show()
         Assert.True(Global.My.MyProject.Forms.MainForm.Visible)
+        ' While the main window is open, the timer keeps its status current
+        SettingManager.SetApplicationSetting("BackupRequested", "0")
+        SettingManager.SetApplicationSetting("DaillyBackupStart", New DateTime(2001, 1, 10, 6, 15, 0).ToString())
+        startup.NotificationTimer.Interval = 50
+        Dim waitUntil As DateTime = Now.AddSeconds(5)
+        Do Until Global.My.MyProject.Forms.MainForm.LastBackupGlobalStatusTextBox.Text.EndsWith("06:15") OrElse Now > waitUntil
+            Application.DoEvents()
+        Loop
+        Assert.EndsWith("06:15", Global.My.MyProject.Forms.MainForm.LastBackupGlobalStatusTextBox.Text)
         Global.My.MyProject.Forms.MainForm.Close()
+        ' The tray icon goes as on Quit, with the balloon that the timer may have shown
+        startup.backupixNotifyIcon.Dispose()
         startup.Close()
     End Sub
 

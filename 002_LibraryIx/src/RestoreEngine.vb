@@ -87,6 +87,7 @@ Public Class RestoreEngine
                     Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
                     Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgDpAGMAZQBwAHQAaQBvAG4AIABkAHUAIABiAGwAbwBjACAAOgAgAA==") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
                     Utilities.Log(msg, msg2)
+                    bw.Close()
                     Return False
                 End If
 
@@ -103,6 +104,7 @@ Public Class RestoreEngine
                         Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
                         Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAZADpAGMAcgB5AHAAdABhAGcAZQAgADoAIAA=") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
                         Utilities.Log(msg, msg2)
+                        bw.Close()
                         Return False
                     End If
 
@@ -135,6 +137,7 @@ Public Class RestoreEngine
 
             Else
 
+                IO.File.Delete(originalFileFullPath)
                 IO.File.Move(tmpFilePath, originalFileFullPath)
 
             End If

@@ -323,11 +323,9 @@ Partial Public Class WebServices
         End Try
     End Function
 
-    Public Shared Function ServerEraseDeletedFiles(ByVal username As String, ByVal password As String) As Boolean
+    Public Shared Function ServerEraseDeletedFiles(ByVal username As String, ByVal password As String, ByVal computerName As String) As Boolean
         Try
             Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("RQBmAGYAYQBjAGUAbQBlAG4AdAAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAZABlACAAbABhACAAYwBvAHIAYgBlAGkAbABsAGUALgA="))
-            Dim computerName As String = My.Computer.Name
-
             Dim service As New webservice.ServerEraseDeletedFiles.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then

@@ -439,11 +439,13 @@ Partial Class MainForm
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(10, 51)
         Me.Label1.Text = StringDecoder.DecodeBase64Unicode("SABlAHUAcgBlACAAZABlACAAZADpAGIAdQB0ACAAOgA=")
+        Me.StartTimePicker.Enabled = False
         Me.StartTimePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
         Me.StartTimePicker.Location = New System.Drawing.Point(150, 48)
         Me.StartTimePicker.ShowUpDown = True
         Me.StartTimePicker.Size = New System.Drawing.Size(100, 20)
         Me.ShutdownCheckBox.AutoSize = True
+        Me.ShutdownCheckBox.Enabled = False
         Me.ShutdownCheckBox.Location = New System.Drawing.Point(10, 76)
         Me.ShutdownCheckBox.Text = StringDecoder.DecodeBase64Unicode("RQB0AGUAaQBuAGQAcgBlACAAbAAnAG8AcgBkAGkAbgBhAHQAZQB1AHIAIADgACAAbABhACAAZgBpAG4AIABkAGUAIABsAGEAIABzAGEAdQB2AGUAZwBhAHIAZABlAA==")
         Me.Label2.AutoSize = True
@@ -545,17 +547,6 @@ Partial Class MainForm
         Me.Name = StringDecoder.DecodeBase64Unicode("TQBhAGkAbgBGAG8AcgBtAA==")
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = StringDecoder.DecodeBase64Unicode("QgBhAGMAawB1AHAASQB4AA==")
-        ' Each tab loads its settings when it is entered and saves them when it is left.
-        AddHandler Me.StatusTab.Enter, AddressOf Me.UpdateStatusTabHandler
-        AddHandler Me.ConnectionTab.Enter, AddressOf Me.UpdateConnectionTabHandler
-        AddHandler Me.ConnectionTab.Leave, AddressOf Me.SaveConnectionTabHandler
-        AddHandler Me.SchedulerTab.Enter, AddressOf Me.UpdateSchedulerTabHandler
-        AddHandler Me.SchedulerTab.Leave, AddressOf Me.SaveSchedulerTabHandler
-        AddHandler Me.DirectoryListTab.Enter, AddressOf Me.UpdateDirectoryListTabHandler
-        AddHandler Me.DirectoryListTab.Leave, AddressOf Me.SaveDirectoryListTabHandler
-        AddHandler Me.ExclusionListTab.Enter, AddressOf Me.UpdateExclusionListTabHandler
-        AddHandler Me.ExclusionListTab.Leave, AddressOf Me.SaveExclusionListTabHandler
-        AddHandler Me.LogTab.Enter, AddressOf Me.UpdateLogTabHandler
         ' The form opens in its small layout, sized for the global status; choosing another tab brings back the full size.
         AddHandler Me.MainTabs.SelectedIndexChanged, AddressOf Me.SaveWindowStateHandler
         CType(Me.DirectoryListDataGridView, System.ComponentModel.ISupportInitialize).EndInit()

@@ -110,6 +110,26 @@ Partial Public Class MainForm
         Me.Width = _normalWindowWidth
     End Sub
 
+    'Each tab loads its settings when it is chosen and saves them when it is left. A TabPage's
+    'Enter is not used: Mono raises it again on every focus move inside the page.
+    Private Sub MainTabs_Selected(ByVal sender As System.Object, _
+                                  ByVal e As System.Windows.Forms.TabControlEventArgs) Handles MainTabs.Selected
+        If e.TabPage Is StatusTab Then UpdateStatusTabHandler(sender, e)
+        If e.TabPage Is ConnectionTab Then UpdateConnectionTabHandler(sender, e)
+        If e.TabPage Is SchedulerTab Then UpdateSchedulerTabHandler(sender, e)
+        If e.TabPage Is DirectoryListTab Then UpdateDirectoryListTabHandler(sender, e)
+        If e.TabPage Is ExclusionListTab Then UpdateExclusionListTabHandler(sender, e)
+        If e.TabPage Is LogTab Then UpdateLogTabHandler(sender, e)
+    End Sub
+
+    Private Sub MainTabs_Deselecting(ByVal sender As System.Object, _
+                                     ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles MainTabs.Deselecting
+        If e.TabPage Is ConnectionTab Then SaveConnectionTabHandler(sender, e)
+        If e.TabPage Is SchedulerTab Then SaveSchedulerTabHandler(sender, e)
+        If e.TabPage Is DirectoryListTab Then SaveDirectoryListTabHandler(sender, e)
+        If e.TabPage Is ExclusionListTab Then SaveExclusionListTabHandler(sender, e)
+    End Sub
+
     'Update methods for the main form status and separate tabs
     Public Sub CallUpdateGlobalStatusTab()
         SettingsBinder.RefreshLastBackupStatus()

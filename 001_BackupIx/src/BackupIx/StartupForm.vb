@@ -32,6 +32,11 @@ Public Class StartupForm
 
     Private Sub NotificationTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotificationTimer.Tick
         RefreshTrayText()
+        'The main window, while it is open, follows the state of the backups
+        If Application.OpenForms.OfType(Of MainForm)().Any() Then
+            My.Forms.MainForm.CallUpdateGlobalStatusTab()
+            My.Forms.MainForm.CallUpdateStatusTab()
+        End If
         Dim notif As NotificationManager.Notification = New NotificationManager().GetNextNotificationToBeRaised()
         If notif.code <> "" Then
             Select Case notif.criticality

@@ -112,7 +112,7 @@ Module TrashFormHelper
 
             msg = MsgBox(StringHelpers.StringDecoder.DecodeBase64Unicode("QQBUAFQARQBOAFQASQBPAE4AIAA6ACAAdgBvAHUAcwAgAGEAbABsAGUAegAgAGQA6QBmAGkAbgBpAHQAaQB2AGUAbQBlAG4AdAAgAGUAZgBmAGEAYwBlAHIAIABsAGUAcwAgAGYAaQBjAGgAZQByAHMAIABkAGUAIABsAGEAIABjAG8AcgBiAGUAaQBsAGwAZQAuACAAVQBuAGUAIABmAG8AaQBzACAAbABlAHMAIABmAGkAYwBoAGkAZQByAHMAIABlAGYAZgBhAGMA6QBzACwAIABpAGwAIABlAHMAdAAgAGkAbQBwAG8AcwBzAGkAYgBsAGUAIABkAGUAIABsAGUAcwAgAHIA6QBjAHUAcADpAHIAZQByAC4ADQANAEUAdABlAHMAIAB2AG8AdQBzACAAcwD7AHIAIABkAGUAIAB2AG8AdQBsAG8AaQByACAAYwBvAG4AdABpAG4AdQBlAHIAIAA/ACAA"), MsgBoxStyle.OkCancel, StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG4AZgBpAHIAbQBhAHQAaQBvAG4A"))
             If msg = MsgBoxResult.Ok Then
-                Return LibraryIx.WebServices.ServerEraseDeletedFiles(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword)
+                Return LibraryIx.WebServices.ServerEraseDeletedFiles(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword, My.Forms.RestoreForm.ComputerNameComboBox.Text)
             End If
             ' Cancel erases nothing and still counts as success. Only an exception returns False.
             Return True
