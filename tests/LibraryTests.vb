@@ -228,11 +228,14 @@ Public Class LibraryTests
             Sub()
                 For i As Integer = 1 To 2
                     Using client = listener.AcceptTcpClient(), reader As New StreamReader(client.GetStream())
-                        Dim line As String = reader.ReadLine()
+                        Dim line As String = reader.ReadLine(), length As Integer = 0
                         While line <> ""
                             seen.Add(line)
+                            If line.StartsWith("Content-Length: ") Then length = CInt(line.Substring(16))
                             line = reader.ReadLine()
                         End While
+                        ' The whole request is read first, so that the reply never cuts its body off.
+                        reader.ReadBlock(New Char(length) {}, 0, length)
                         Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 407 Proxy Authentication Required" & vbCrLf & "Proxy-Authenticate: Basic realm=""p""" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
                         client.GetStream().Write(reply, 0, reply.Length)
                     End Using
