@@ -1,11 +1,16 @@
 ' STAND-IN for the BackupIx backup server (the SOAP web services that LibraryIx's
 ' webservice/*/Reference.vb clients call). The real server cannot be had; this small program does
-' its work in memory (nothing on disk, everything is forgotten when it stops). Not for production.
+' its work in memory. Not for production.
 '
-' Start:   mono BackupServer.exe [PORT] [user:password ...]
+' Start:   mono BackupServer.exe [PORT] [--state=FILE] [user:password ...]
 '          PORT defaults to 8089. It listens on http://localhost:PORT/ and http://127.0.0.1:PORT/ and
 '          answers the method element of the SOAP body, whatever the URL path. Each user:password
-'          given creates an account (standing in for the sign-up site, no e-mail, no checks).
+'          given creates an account unless it exists (standing in for the sign-up site, no e-mail,
+'          no checks).
+' State:   without --state everything is forgotten when it stops. With it, the state (accounts,
+'          computers, keys, folders, files, versions, blocks, trash, last id) is read from FILE when
+'          it exists and written to FILE after each call that changes something. Delete FILE to
+'          start afresh.
 ' Wire:    SOAP 1.1 RPC/encoded as Mono's SoapHttpClientProtocol sends it. Parameters are read by
 '          element name (Mono leaves out a parameter that is Nothing). The answer is
 '          <tns:MethodResponse> in the request's namespace with one element, "rc" ("fileId" for
@@ -55,9 +60,12 @@ Module Program
 
     Sub Main(ByVal args As String())
         Dim port As Integer = If(args.Length > 0, CInt(args(0)), 8089)
-        For Each account As String In args.Skip(1)
+        For Each stateFile As String In args.Skip(1).Where(Function(x) x.StartsWith("--state="))
+            Store.Open(stateFile.Substring(8))
+        Next
+        For Each account As String In args.Skip(1).Where(Function(x) Not x.StartsWith("--state="))
             Dim i As Integer = account.IndexOf(":"c)
-            If i > 0 Then Store.AddAccount(account.Substring(0, i), account.Substring(i + 1), "")
+            If i > 0 AndAlso Not Store.Accounts.Any(Function(x) x.Name = account.Substring(0, i)) Then Store.AddAccount(account.Substring(0, i), account.Substring(i + 1), "")
         Next
         Dim listener As New HttpListener()
         listener.Prefixes.Add("http://localhost:" & port & "/")
@@ -102,6 +110,7 @@ Module Program
                 a(p.LocalName) = ValueOf(soapBody, p)
             Next
             result = Store.Answer(method, a)
+            If Not RecordResults.Contains(method) AndAlso Not method.StartsWith("ServerCheck") Then Store.Save()
             If TypeOf result Is Long AndAlso RecordResults.Contains(method) Then
                 answer = Fault("Erreur " & result)
             Else

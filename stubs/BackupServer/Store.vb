@@ -1,8 +1,10 @@
 ' STAND-IN for the BackupIx backup server: its accounts, computers, folders, files, versions and
-' blocks, kept in memory, and the work of each operation (codes: see the top of Program.vb).
+' blocks, kept in memory and, when a state file is given, written to it after each change (see the
+' top of Program.vb), and the work of each operation (codes: see the top of Program.vb).
 ' Names of folders and files arrive encrypted as hex and stay opaque; a file's folder path arrives
 ' in ServerInitialiseFileTransfer.fileDir as its names joined by "\".
 
+<Serializable>
 Friend Class Account
     Public Name, Password, Email As String
     Public Created As Date = DateTime.Now
@@ -10,6 +12,7 @@ Friend Class Account
     Public Computers As New List(Of Computer)
 End Class
 
+<Serializable>
 Friend Class Computer
     Public Id As Long
     Public Name As String
@@ -21,11 +24,13 @@ Friend Class Computer
     Public Files As New List(Of BackedFile)
 End Class
 
+<Serializable>
 Friend Class Folder
     Public Id, ParentId As Long
     Public Name As String
 End Class
 
+<Serializable>
 Friend Class BackedFile
     Public Id, DirId As Long
     Public Name, Created As String
@@ -34,6 +39,7 @@ Friend Class BackedFile
     Public Versions As New List(Of Version)
 End Class
 
+<Serializable>
 Friend Class Version
     Public Id As Long
     Public Number, FileLen, NumberOfBlocks As Integer
@@ -44,6 +50,7 @@ Friend Class Version
     End Function
 End Class
 
+<Serializable>
 Friend Class Block
     Public Id, Size As Long
     Public Length As Integer
@@ -53,8 +60,28 @@ End Class
 
 Friend Module Store
 
-    Private ReadOnly Accounts As New List(Of Account)
+    Friend ReadOnly Accounts As New List(Of Account)
     Private lastId As Long
+    Private statePath As String
+
+    ''' <summary>Carries on from the state file when it exists; Save writes it again.</summary>
+    Public Sub Open(ByVal path As String)
+        statePath = path
+        If Not IO.File.Exists(path) Then Return
+        Using stream As IO.Stream = IO.File.OpenRead(path)
+            Dim state As Object() = New BinaryFormatter().Deserialize(stream)
+            Accounts.AddRange(state(0))
+            lastId = state(1)
+        End Using
+    End Sub
+
+    Public Sub Save()
+        If statePath Is Nothing Then Return
+        Using stream As IO.Stream = IO.File.Create(statePath)
+            Dim formatter As New BinaryFormatter()
+            formatter.Serialize(stream, New Object() {Accounts, lastId})
+        End Using
+    End Sub
 
     Private Function NewId() As Long
         lastId += 1
@@ -87,6 +114,7 @@ Friend Module Store
         Else
             Return 400
         End If
+        Save()
         Return 200
     End Function
 
