@@ -68,12 +68,15 @@ Public Class LibraryTests
         Dim folders As New System.Collections.ObjectModel.Collection(Of DirectoryToBackup)
         folders.Add(New DirectoryToBackup With {.directoryName = "c:\docs", .includeSubDirectories = True, .versions = 3})
         folders.Add(New DirectoryToBackup With {.directoryName = "d:\images", .versions = 1, .encryption = True})
+        folders.Add(New DirectoryToBackup With {.directoryName = "e:\do;re#mi %3B", .versions = 2})
         Dim folderList As New DirectoryListManager
         folderList.SaveDirectoryList(folders)
-        Assert.Equal(2, folderList.CountDirectories())
+        Assert.Equal(3, folderList.CountDirectories())
         Dim back = folderList.GetDirectoryList()
-        Assert.Equal(folders(0), back(0))
-        Assert.Equal(folders(1), back(1))
+        Assert.Equal(folders, back)
+        ' A stored list that does not parse counts no folder
+        SettingManager.SetApplicationSetting("DirectoryList", "c:\docs")
+        Assert.Equal(0, folderList.CountDirectories())
 
         SettingManager.SetApplicationSetting("ComputerList", "")
         Dim computers As New ComputerListManager
@@ -81,8 +84,10 @@ Public Class LibraryTests
         computers.SetComputerPassphrase("PC1", "ancienne")
         computers.SetComputerPassphrase("PC2", "deux")
         computers.SetComputerPassphrase("PC1", "nouvelle")
+        computers.SetComputerPassphrase("PC3", "t;r#o%23is")
         Assert.Equal("nouvelle", computers.GetComputerPassphrase("PC1"))
         Assert.Equal("deux", computers.GetComputerPassphrase("PC2"))
+        Assert.Equal("t;r#o%23is", computers.GetComputerPassphrase("PC3"))
         Assert.Matches("^[0-9A-F]+$", SettingManager.GetApplicationSetting("ComputerList"))
     End Sub
 
@@ -124,6 +129,7 @@ Public Class LibraryTests
         Assert.Equal(File.ReadAllText(source), File.ReadAllText(source & ".back"))
         Assert.False(Utilities.DecompressFile(source, source & ".bad"))
         Assert.Equal("escape.hlp", Utilities.GetFileName("c:\winnt\system32\escape.hlp"))
+        Assert.Equal("escape.hlp", Utilities.GetFileName("escape.hlp"))
         Assert.Equal("c:\winnt\system32", Utilities.GetFilePath("c:\winnt\system32\escape.hlp"))
         Assert.Equal("escape.hlp", Utilities.GetFileName("/home/jean/escape.hlp"))
         Assert.Equal("/home/jean", Utilities.GetFilePath("/home/jean/escape.hlp"))

@@ -21,12 +21,27 @@ Public Class MainWindowTests
     ' Answers the next message box from a timer that runs inside its modal loop; the timer is
     ' stopped once it has answered one.
     Friend Shared Function AnswerNextMsgBox(ByVal answer As DialogResult) As Timer
-        Dim t As New Timer With {.Interval = 200}
+        Return AnswerDialogs(answer)
+    End Function
+
+    ' Answers the modal windows that come up in turn, one answer each: a DialogResult closes the
+    ' window with it, a text is typed in its text box (if any) and accepted.
+    Friend Shared Function AnswerDialogs(ParamArray answers As Object()) As Timer
+        Dim t As New Timer With {.Interval = 200}, answered As New List(Of Form)
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.Modal Then
-                                       t.Stop()
-                                       f.DialogResult = answer
+                                   If f.Modal AndAlso Not answered.Contains(f) Then
+                                       Dim answer As Object = answers(answered.Count)
+                                       answered.Add(f)
+                                       If answered.Count = answers.Length Then t.Stop()
+                                       If TypeOf answer Is DialogResult Then
+                                           f.DialogResult = answer
+                                       Else
+                                           For Each box As TextBox In f.Controls.OfType(Of TextBox)()
+                                               box.Text = answer
+                                           Next
+                                           CType(f.AcceptButton, Button).PerformClick()
+                                       End If
                                        Exit For
                                    End If
                                Next
@@ -308,6 +323,12 @@ Public Class MainWindowTests
         Assert.True(InputValidator.ValidateNumericInRange("2.6", "Versions", 1, 3))
         box = AnswerNextMsgBox(DialogResult.OK)
         Assert.False(InputValidator.ValidateNumericInRange("3.6", "Versions", 1, 3))
+        box = AnswerNextMsgBox(DialogResult.OK)
+        Assert.False(InputValidator.ValidateNumericInRange("99999999999", "Versions", 1, 3))
+        ' The prompt warns of a number out of range and asks again; cancelling it gives 0
+        box = AnswerDialogs("99999999999", DialogResult.OK, DialogResult.Cancel)
+        Assert.Equal(0.0, InputValidator.PromptForIntegerInRange("Versions", "Versions", 3, 1, 3))
+        Assert.False(box.Enabled)
     End Sub
 
     <Fact>

@@ -72,6 +72,34 @@ Public Class RestoreTests
         Assert.Equal(New Byte() {1, 2, 3}, IO.File.ReadAllBytes(Path.Combine(target, "f.txt")))
         ' Restoring files (not a version) takes the newest one.
         Assert.Equal(2, RestoreOperations.FindLatestVersion(fileId, Pc).versionNumber)
+        ' A version still chosen once no file is: nothing to restore
+        first.Selected = True
+        f.FileListView.SelectedItems.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Selected = False)
+        RestoreSelectedFile(Pc)
+    End Sub
+
+    <Fact>
+    Public Sub RestoreTargetAsksBeforeReplacingAFileOfTheChosenFolder()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "restoretests", Guid.NewGuid().ToString("N")), name As String = "f.txt"
+        Directory.CreateDirectory(folder)
+        IO.File.WriteAllText(Path.Combine(folder, name), "")
+        Dim target As String = folder
+        ' The save dialog, opened on the folder with the name, is accepted; then the question
+        Dim boxes As Timer = MainWindowTests.AnswerDialogs("", DialogResult.Yes)
+        Assert.True(RestoreOperations.ChooseRestoreTarget(target, name))
+        Dim asked As Boolean = Not boxes.Enabled
+        boxes.Stop()
+        Assert.True(asked)
+        Assert.Equal({folder, "f.txt"}, {target, name})
+    End Sub
+
+    <Fact>
+    Public Sub FileListThatTheServerRefusesKeepsItsErrorShown()
+        Dim f As RestoreForm = OpenFolder(Upload({8}))
+        UserInfos.SetLocalPassword("wrong")
+        RefreshFileList(Pc)
+        UserInfos.SetLocalPassword(TestSupport.Pass)
+        Assert.Equal(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAYwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAZABlAHAAdQBpAHMAIABsAGUAIABzAGUAcgB2AGUAdQByAC4A"), f.RestoreFormToolStripStatusLabel.Text)
     End Sub
 
     <Fact>

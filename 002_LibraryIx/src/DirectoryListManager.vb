@@ -9,6 +9,11 @@ Public Class DirectoryListManager
 
     Private Const FIELD_SEPARATOR As String = ";"
     Private Const LINE_SEPARATOR As String = "#"
+    ' A folder name keeps its own separators as these escapes (and "%" as "%25").
+    Private Const ESCAPE As String = "%"
+    Private Const ESCAPED_ESCAPE As String = "%25"
+    Private Const ESCAPED_FIELD_SEPARATOR As String = "%3B"
+    Private Const ESCAPED_LINE_SEPARATOR As String = "%23"
 
 #End Region 'Private Constants
 
@@ -29,7 +34,7 @@ Public Class DirectoryListManager
                 If line.Length > 0 Then
                     directoryLines = line.Split(FIELD_SEPARATOR.ToCharArray)
                     directory = New DirectoryToBackup
-                    directory.directoryName = directoryLines(0)
+                    directory.directoryName = directoryLines(0).Replace(ESCAPED_FIELD_SEPARATOR, FIELD_SEPARATOR).Replace(ESCAPED_LINE_SEPARATOR, LINE_SEPARATOR).Replace(ESCAPED_ESCAPE, ESCAPE)
                     directory.includeSubDirectories = CBool(directoryLines(1))
                     directory.versions = CInt(directoryLines(2))
                     directory.encryption = CBool(directoryLines(3))
@@ -39,7 +44,7 @@ Public Class DirectoryListManager
             Return directoryCollection
         Catch exceptionError As Exception
             Utilities.Log(StringHelpers.StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringHelpers.StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGwAaQByAGUAIABsAGEAIABsAGkAcwB0AGUAIABkAGUAcwAgAHIA6QBwAGUAcgB0AG8AaQByAGUAcwAgAOAAIABzAGEAdQB2AGUAZwBhAHIAZABlAHIA"))
-            Return Nothing
+            Return New Collection(Of DirectoryToBackup)
         End Try
     End Function
 
@@ -50,7 +55,7 @@ Public Class DirectoryListManager
         Dim directoryList As String
         directoryList = ""
         For Each directory In directoryCollection
-            directoryLine = directory.directoryName & FIELD_SEPARATOR & _
+            directoryLine = directory.directoryName.Replace(ESCAPE, ESCAPED_ESCAPE).Replace(FIELD_SEPARATOR, ESCAPED_FIELD_SEPARATOR).Replace(LINE_SEPARATOR, ESCAPED_LINE_SEPARATOR) & FIELD_SEPARATOR & _
             CStr(directory.includeSubDirectories) & FIELD_SEPARATOR & _
             CStr(directory.versions) & FIELD_SEPARATOR & _
             CStr(directory.encryption) & FIELD_SEPARATOR

@@ -88,6 +88,8 @@ Public Class SettingManager
             ' Overwrites any existing value of the same name, whatever its stored kind, and
             ' always writes it as a string.
             bc.SetValue(name, value)
+            bc.Close()
+            software.Close()
             Return True
         Catch ex As Exception
             Utilities.Log(Chr(68) + Chr(69) + Chr(66) + Chr(85) + Chr(71), Chr(69) + Chr(114) + Chr(114) + Chr(111) + Chr(114) + Chr(32) + Chr(83) + Chr(101) + Chr(116) + Chr(83) + Chr(101) + Chr(116) + Chr(116) + Chr(105) + Chr(110) + Chr(103) + Chr(32) + Chr(58) + Chr(32) + ex.Message)
@@ -147,8 +149,10 @@ Public Class SettingManager
             ' can fail, log and return Nothing.
             Dim software As RegistryKey = hklm.OpenSubKey(Chr(83) + Chr(79) + Chr(70) + Chr(84) + Chr(87) + Chr(65) + Chr(82) + Chr(69), True)
             Dim bc As RegistryKey = software.OpenSubKey(Chr(66) + Chr(97) + Chr(99) + Chr(107) + Chr(117) + Chr(112) + Chr(73) + Chr(120), True)
-            If bc Is Nothing Then Return Nothing
+            If bc Is Nothing Then software.Close() : Return Nothing
             Dim oVal As Object = bc.GetValue(name)
+            bc.Close()
+            software.Close()
             If oVal Is Nothing Then Return ""
             ' Values written by SetApplicationSetting are always strings. A value of another
             ' registry kind written elsewhere is converted by CStr, and one CStr cannot

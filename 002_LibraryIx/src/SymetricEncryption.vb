@@ -28,7 +28,7 @@ Public Class SymetricEncryption
             If Not (GetKeyAndIV(key, IV)) Then Return Nothing
             Return Utilities.byte2hex(encryptRijndael(byteArray, key, IV))
         Catch ex As Exception
-            Return ""
+            Return Nothing
         End Try
     End Function
     'Retourne une key et un IV pour l'algorithme RijndaelManaged
@@ -176,7 +176,7 @@ Public Class UserInfos
     'Affecte un nom d'utilisateur local
     Public Shared Function SetLocalUsername(ByVal username As String) As Boolean
         Try
-            SettingManager.SetApplicationSetting("Username", SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(username)))
+            If Not SettingManager.SetApplicationSetting("Username", SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(username))) Then Return False
             Return True
         Catch ex As Exception
             Return False
@@ -196,7 +196,7 @@ Public Class UserInfos
     'Modifie le mot de passe de l'utilisateur
     Public Shared Function SetLocalPassword(ByVal password As String) As Boolean
         Try
-            SettingManager.SetApplicationSetting("Password", SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(password)))
+            If Not SettingManager.SetApplicationSetting("Password", SymetricEncryption.EncodeByteArrayToHexString(Utilities.string2byte(password))) Then Return False
             Return True
         Catch ex As Exception
             Return False

@@ -315,15 +315,13 @@ Public Class Utilities
     'Returns a file's name (without path).
     'Exemplo: path = c:\winnt\system32\escape.hlp --> name = escape.hlp
     Public Shared Function GetFileName(ByVal fileName As String) As String
-        ' An empty string makes dotPos -1, and indexing it throws, since there is no Try here.
         Dim dotPos As Integer = fileName.Length - 1
 
-        While fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") And fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("LwA=") And dotPos > 0
+        While dotPos >= 0 AndAlso fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") AndAlso fileName(dotPos) <> StringHelpers.StringDecoder.DecodeBase64Unicode("LwA=")
             dotPos = dotPos - 1
         End While
 
-        ' If no separator is found, the scan stops at index 0 and the first character is dropped
-        ' too.
+        ' If no separator is found, the scan ends at -1 and the whole name is returned.
         Return fileName.Substring(dotPos + 1)
     End Function
 

@@ -243,7 +243,7 @@ Module RestoreOperations
                         Dim ext2 As String = "QQB0AHQAZQBuAHQAaQBvAG4A"
                         MsgBox(StringDecoder.DecodeBase64Unicode(ext), MsgBoxStyle.Exclamation, StringDecoder.DecodeBase64Unicode(ext2))
                         errorMessage = False
-                    ElseIf IO.File.Exists(selectedDirName) Then
+                    ElseIf IO.File.Exists(RestoreForm.RestoreSaveFileDiaLog.FileName) Then
                         Dim ext As String = "QQB0AHQAZQBuAHQAaQBvAG4AIABsAGUAIABmAGkAYwBoAGkAZQByACAAZQB4AGkAcwB0AGUAIABkAOkAagDgACwAIAB2AG8AdQBsAGUAegAtAHYAbwB1AHMAIABsACcA6QBjAHIAYQBzAGUAcgAgAD8A"
                         Dim ext2 As String = "QQB0AHQAZQBuAHQAaQBvAG4A"
                         DRESULT = MsgBox(StringDecoder.DecodeBase64Unicode(ext), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode(ext2))

@@ -24,10 +24,11 @@ Partial Module BackupHelpers
         Dim rc As Boolean
 
         If TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, nodeComputerName) = False Then
+            RestoreForm.Cursor = Cursors.Arrow
             Exit Sub
         End If
 
-        Dim question As String = StringDecoder.DecodeBase64Unicode("QwBvAG0AYgBpAGUAbgAgAGQAZQAgAHYAZQByAHMAaQBvAG4AcwAgAHYAbwB1AGwAZQB6AC0AdgBvAHUAcwAgAGcAYQByAGQAZQByACAAcwB1AHIAIABsAGUAIABzAGUAcgB2AGUAdQByACAALQAgADEAIAB2AGUAcgBzAGkAbwBuACAAbQBpAG4AaQBtAHUAbQAgAC0AIABwAG8AdQByACAAbABlACAAZgBpAGMAaABpAGUAcgAgAA==") & filename & StringDecoder.DecodeBase64Unicode("IAA/AA==")
+        Dim question As String = StringDecoder.DecodeBase64Unicode("QwBvAG0AYgBpAGUAbgAgAGQAZQAgAHYAZQByAHMAaQBvAG4AcwAgAHYAbwB1AGwAZQB6AC0AdgBvAHUAcwAgAGcAYQByAGQAZQByACAAcwB1AHIAIABsAGUAIABzAGUAcgB2AGUAdQByACAALQAgADEAIAB2AGUAcgBzAGkAbwBuACAAbQBpAG4AaQBtAHUAbQAgAC0AIABwAG8AdQByACAAbABlACAAZgBpAGMAaABpAGUAcgAgAA==") & RestoreForm.FileListView.SelectedItems(0).Text & StringDecoder.DecodeBase64Unicode("IAA/AA==")
         ' The prompt's answer comes back as a Double and is rounded to an integer just below. The
         ' upper value passed in comes from an application setting.
         Dim result As Double = InputValidator.PromptForIntegerInRange(question, StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAA=="), 3, 1, CDbl(SettingManager.GetApplicationSetting(StringDecoder.DecodeBase64Unicode("VgBlAHIAcwBpAG8AbgBzAFQAbwBLAGUAZQBwAA=="))))
@@ -41,6 +42,7 @@ Partial Module BackupHelpers
             If rc = False Then
                 ' One unreadable item ends the loop; items before it have already been purged on
                 ' the server.
+                RestoreForm.Cursor = Cursors.Arrow
                 Exit Sub
             End If
 
@@ -92,6 +94,7 @@ Partial Module BackupHelpers
         Dim rc As Boolean = TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, computerName)
 
         If rc = False Then
+            RestoreForm.Cursor = Cursors.Arrow
             Exit Sub
         End If
 
@@ -100,6 +103,7 @@ Partial Module BackupHelpers
             rc = ReadFileItemFields(item, backupId, filename, fileStatus)
 
             If rc = False Then
+                RestoreForm.Cursor = Cursors.Arrow
                 Exit Sub
             End If
 

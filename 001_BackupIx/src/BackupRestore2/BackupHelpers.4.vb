@@ -36,10 +36,11 @@ Partial Module BackupHelpers
         SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzAC4ALgAuAA=="))
         ' The status text is set before and after this call, so the second message appears only
         ' once the list is filled.
-        PopulateServerFiles(path, My.Forms.RestoreForm.FileListView, My.Forms.RestoreForm.DirTreeView.SelectedNode)
+        Dim loaded As Boolean = PopulateServerFiles(path, My.Forms.RestoreForm.FileListView, My.Forms.RestoreForm.DirTreeView.SelectedNode)
         My.Forms.RestoreForm.FileListView.View = View.Details
         My.Forms.RestoreForm.VersionListView.Clear()
-        SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
+        ' A failed load keeps the error status that PopulateServerFiles set.
+        If loaded Then SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
     End Sub
 
     Public Sub ConfigureListColumns(ByVal listView As ListView)

@@ -118,7 +118,7 @@ Namespace BackupRestore2
                 Dim fileId As Int64
                 Dim fileName As String = ""
                 Dim fileVersion As String = ""
-                If Not ReadFileItemFields(My.Forms.RestoreForm.FileListView.SelectedItems(0), fileId, fileName, fileVersion) Then Return
+                If My.Forms.RestoreForm.FileListView.SelectedItems.Count = 0 OrElse Not ReadFileItemFields(My.Forms.RestoreForm.FileListView.SelectedItems(0), fileId, fileName, fileVersion) Then Return
 
                 Dim versionId As Int64 = 0
                 Dim versionDetail As String = ""

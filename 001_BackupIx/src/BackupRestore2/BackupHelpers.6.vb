@@ -118,10 +118,12 @@ Partial Friend Module BackupHelpers
                 If IsNumeric(strX) And IsNumeric(strY) Then
                     Dim valX As Double = strX
                     Dim valY As Double = strY
-                    If valX >= valY Then
+                    If valX > valY Then
                         returnVal = 1
-                    Else
+                    ElseIf valX < valY Then
                         returnVal = -1
+                    Else
+                        returnVal = 0
                     End If
 
                 Else

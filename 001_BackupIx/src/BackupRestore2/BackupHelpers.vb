@@ -16,9 +16,10 @@ Partial Module BackupHelpers
             SetStatusText(remark)
         Else
             SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAUABDAC4ALgAuAA=="))
-            LoadComputerList()
+            Dim loaded As Boolean = LoadComputerList()
 
             SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAUABDAC4ALgAuAA=="))
+            If Not loaded Then SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAYwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAUABDAA=="))
             ' Select the local computer
             For Each item As Object In RestoreForm.ComputerNameComboBox.Items
                 ' The first exact match is selected. If none matches, the selection is left as it

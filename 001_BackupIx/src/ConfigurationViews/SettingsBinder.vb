@@ -300,10 +300,8 @@ Friend Module SettingsBinder
             ' Boolean and Integer fields are turned into text by implicit conversion here, and
             ' CBool and CInt in SaveDirectoryListFromGrid turn that text back, so the two methods
             ' must stay in step.
-            Dim line As String = String.Concat(New String() {de.directoryName, StringDecoder.DecodeBase64Unicode("OwA="), de.includeSubDirectories, StringDecoder.DecodeBase64Unicode("OwA="), de.versions, StringDecoder.DecodeBase64Unicode("OwA="), de.encryption})
-            ' Split cuts at every ';', so a ';' inside any field spreads the row over extra cells
-            ' and pushes later values into the wrong columns.
-            My.Forms.MainForm.DirectoryListDataGridView.Rows.Add(line.Split(New Char() {";"c}))
+            ' One cell per field, so a ';' in a folder name stays in its own cell.
+            My.Forms.MainForm.DirectoryListDataGridView.Rows.Add(New String() {de.directoryName, de.includeSubDirectories, de.versions, de.encryption})
         Next
         ' Formatting runs after the rows are added, and it also sets AllowUserToAddRows to False,
         ' which SaveDirectoryListFromGrid relies on.

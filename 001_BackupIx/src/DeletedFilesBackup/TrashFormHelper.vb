@@ -4,7 +4,7 @@ Module TrashFormHelper
     '---------------------------------------------------------------------------
     Public Sub SetStatusText(ByVal s As String)
         My.Forms.TrashForm.TrashFormToolStripStatusLabel.Text = s
-        My.Forms.RestoreForm.Refresh()
+        My.Forms.TrashForm.Refresh()
     End Sub
 
     '---------------------------------------------------------------------------
@@ -26,8 +26,11 @@ Module TrashFormHelper
         ' Loading the list reports no progress, so the bar stays hidden.
         My.Forms.TrashForm.TrashFormProgressBar.Visible = False
         SetupListViewColumns(My.Forms.TrashForm.DeletedFileListView)
-        LoadServerDeletedFiles(s, My.Forms.TrashForm.DeletedFileListView)
-        SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
+        If LoadServerDeletedFiles(s, My.Forms.TrashForm.DeletedFileListView) Then
+            SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
+        Else
+            SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAYwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAcwB1AHAAcAByAGkAbQDpAHMAIABkAGUAcAB1AGkAcwAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
+        End If
     End Sub
 
     '---------------------------------------------------------------------------

@@ -13,8 +13,9 @@ Namespace InputValidation
                 MsgBox(fieldName & DecodeBase64Unicode("IABkAG8AaQB0ACAA6gB0AHIAZQAgAHUAbgAgAG4AbwBtAGIAcgBlAA=="), MsgBoxStyle.Exclamation)
                 Return False
             End If
-            ' CInt rounds first, so "2.6" is checked as 3.
-            Dim number As Double = CInt(value)
+            ' Rounded first as CInt would (halves to even), so "2.6" is checked as 3; a number too
+            ' large for CInt is then above the maximum.
+            Dim number As Double = Math.Round(CDbl(value))
             If number < minimum Then
                 MsgBox(fieldName & DecodeBase64Unicode("IABkAG8AaQB0ACAA6gB0AHIAZQAgAA==") & CStr(minimum) & DecodeBase64Unicode("IABhAHUAIABtAGkAbgBpAG0AdQBtAA=="), MsgBoxStyle.Exclamation)
                 Return False
@@ -30,7 +31,7 @@ Namespace InputValidation
             ' Each prompt shows the previous entry, starting with the default.
             Dim response As String = CStr(defaultValue)
             Dim done As Boolean = False
-            Dim result As Integer = 0
+            Dim result As Double = 0
             Do
                 ' Reset so an empty response after a rejected entry returns 0.
                 result = 0
@@ -42,7 +43,7 @@ Namespace InputValidation
                     MsgBox(DecodeBase64Unicode("TABhACAAdgBhAGwAZQB1AHIAIABzAGEAaQBzAGUAIABkAG8AaQB0ACAA6gB0AHIAZQAgAHUAbgAgAG4AbwBtAGIAcgBlAA=="), MsgBoxStyle.Exclamation)
                 Else
                     ' Halves round to even, so "2.5" becomes 2.
-                    result = CInt(response)
+                    result = Math.Round(CDbl(response))
                     If result < minimum Then
                         MsgBox(DecodeBase64Unicode("TABlACAAbQBpAG4AaQBtAHUAbQAgAGUAcwB0ACAA") & CStr(minimum), MsgBoxStyle.Exclamation)
                     ElseIf result > maximum Then
