@@ -8,11 +8,6 @@ Public Class ComputerListManager
 
     Private Const FIELD_SEPARATOR As String = ";"
     Private Const LINE_SEPARATOR As String = "#"
-    ' A passphrase keeps its own separators as these escapes (and "%" as "%25").
-    Private Const ESCAPE As String = "%"
-    Private Const ESCAPED_ESCAPE As String = "%25"
-    Private Const ESCAPED_FIELD_SEPARATOR As String = "%3B"
-    Private Const ESCAPED_LINE_SEPARATOR As String = "%23"
 
 
 #End Region 'Private Constants
@@ -35,7 +30,7 @@ Public Class ComputerListManager
                 If line.Length > 0 Then
                     computerLines = line.Split(FIELD_SEPARATOR.ToCharArray)
                     If computerLines(0) = computerName Then
-                        Return computerLines(1).Replace(ESCAPED_FIELD_SEPARATOR, FIELD_SEPARATOR).Replace(ESCAPED_LINE_SEPARATOR, LINE_SEPARATOR).Replace(ESCAPED_ESCAPE, ESCAPE)
+                        Return DirectoryListManager.UnescapeField(computerLines(1))
                     End If
                 End If
             Next
@@ -54,7 +49,7 @@ Public Class ComputerListManager
         Dim storedList As String
         Dim fields As String()
         Dim line As String
-        passphrase = passphrase.Replace(ESCAPE, ESCAPED_ESCAPE).Replace(FIELD_SEPARATOR, ESCAPED_FIELD_SEPARATOR).Replace(LINE_SEPARATOR, ESCAPED_LINE_SEPARATOR)
+        passphrase = DirectoryListManager.EscapeField(passphrase)
         storedList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
         computerFound = False
         computerList = ""

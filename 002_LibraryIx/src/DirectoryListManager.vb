@@ -9,7 +9,8 @@ Public Class DirectoryListManager
 
     Private Const FIELD_SEPARATOR As String = ";"
     Private Const LINE_SEPARATOR As String = "#"
-    ' A folder name keeps its own separators as these escapes (and "%" as "%25").
+    ' A field (a folder name here, a passphrase in ComputerListManager) keeps its own separators
+    ' as these escapes (and "%" as "%25").
     Private Const ESCAPE As String = "%"
     Private Const ESCAPED_ESCAPE As String = "%25"
     Private Const ESCAPED_FIELD_SEPARATOR As String = "%3B"
@@ -34,7 +35,7 @@ Public Class DirectoryListManager
                 If line.Length > 0 Then
                     directoryLines = line.Split(FIELD_SEPARATOR.ToCharArray)
                     directory = New DirectoryToBackup
-                    directory.directoryName = directoryLines(0).Replace(ESCAPED_FIELD_SEPARATOR, FIELD_SEPARATOR).Replace(ESCAPED_LINE_SEPARATOR, LINE_SEPARATOR).Replace(ESCAPED_ESCAPE, ESCAPE)
+                    directory.directoryName = UnescapeField(directoryLines(0))
                     directory.includeSubDirectories = CBool(directoryLines(1))
                     directory.versions = CInt(directoryLines(2))
                     directory.encryption = CBool(directoryLines(3))
@@ -55,7 +56,7 @@ Public Class DirectoryListManager
         Dim directoryList As String
         directoryList = ""
         For Each directory In directoryCollection
-            directoryLine = directory.directoryName.Replace(ESCAPE, ESCAPED_ESCAPE).Replace(FIELD_SEPARATOR, ESCAPED_FIELD_SEPARATOR).Replace(LINE_SEPARATOR, ESCAPED_LINE_SEPARATOR) & FIELD_SEPARATOR & _
+            directoryLine = EscapeField(directory.directoryName) & FIELD_SEPARATOR & _
             CStr(directory.includeSubDirectories) & FIELD_SEPARATOR & _
             CStr(directory.versions) & FIELD_SEPARATOR & _
             CStr(directory.encryption) & FIELD_SEPARATOR
@@ -76,6 +77,14 @@ Public Class DirectoryListManager
 
 
 #End Region 'Public Methods
+
+    Friend Shared Function EscapeField(ByVal text As String) As String
+        Return text.Replace(ESCAPE, ESCAPED_ESCAPE).Replace(FIELD_SEPARATOR, ESCAPED_FIELD_SEPARATOR).Replace(LINE_SEPARATOR, ESCAPED_LINE_SEPARATOR)
+    End Function
+
+    Friend Shared Function UnescapeField(ByVal text As String) As String
+        Return text.Replace(ESCAPED_FIELD_SEPARATOR, FIELD_SEPARATOR).Replace(ESCAPED_LINE_SEPARATOR, LINE_SEPARATOR).Replace(ESCAPED_ESCAPE, ESCAPE)
+    End Function
 
 
 End Class
