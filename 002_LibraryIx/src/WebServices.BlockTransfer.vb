@@ -5,7 +5,7 @@ Partial Public Class WebServices
     ''' <summary>
     ''' One proxy is shared by every call of both services. It is assigned outside these methods.
     ''' </summary>
-    Private Shared WP As System.Net.IWebProxy
+    Private Shared SharedProxy As System.Net.IWebProxy
 
 
     '-------------------------------------------------------------------
@@ -25,16 +25,16 @@ Partial Public Class WebServices
             Dim computerName As String = My.Computer.Name
 
             ' Create an instance of the Web Service.
-            Dim _SI As New webservice.ServerInitialiseBlockTransfer.blockwsdl
+            Dim service As New webservice.ServerInitialiseBlockTransfer.blockwsdl
 
             ' Use the proxy if needed.
-            If (NeedsProxy(_SI.Url.ToString)) Then
-                _SI.Proxy = WP
+            If (NeedsProxy(service.Url.ToString)) Then
+                service.Proxy = SharedProxy
             End If
 
             ' CInt narrows the service result to Integer. A value outside the Int32 range throws
             ' here, so the Catch reports WebserviceAccessFailed even though blockId is Int64.
-            Dim blockIdTmp As Integer = CInt(_SI.ServerInitialiseBlockTransfer(username, password, computerName, serverVersionId, Convert.ToBase64String(fileVersionHashCode), blockLength, blockNumber, Convert.ToBase64String(hashCodeSHA512), Convert.ToBase64String(hashCodeRIPEMD160), encryption))
+            Dim blockIdTmp As Integer = CInt(service.ServerInitialiseBlockTransfer(username, password, computerName, serverVersionId, Convert.ToBase64String(fileVersionHashCode), blockLength, blockNumber, Convert.ToBase64String(hashCodeSHA512), Convert.ToBase64String(hashCodeRIPEMD160), encryption))
             Select Case blockIdTmp
                 ' Zero is not accepted as an id. It falls through to Case Else and becomes
                 ' UndefinedServerError.
@@ -124,16 +124,16 @@ Partial Public Class WebServices
             Dim computerName As String = My.Computer.Name
 
             ' Create an instance of the Web Service.
-            Dim _BT As New webservice.ServerBlockTransfer.blockwsdl
+            Dim service As New webservice.ServerBlockTransfer.blockwsdl
 
             ' Use the proxy if needed.
-            If (NeedsProxy(_BT.Url.ToString)) Then
-                _BT.Proxy = WP
+            If (NeedsProxy(service.Url.ToString)) Then
+                service.Proxy = SharedProxy
             End If
 
             ' The block travels as Base64 text, about 4/3 of its size. For example, a
             ' 1,048,576-byte block becomes 1,398,104 characters in the request.
-            Select Case _BT.ServerBlockTransfer(username,
+            Select Case service.ServerBlockTransfer(username,
                                                 password,
                                                 computerName,
                                                 serverBlockId,

@@ -6,17 +6,17 @@ Partial Public Class WebServices
     ''' credentials when ProxyNeeded is 1. An address the proxy bypasses (this machine) goes direct.
     ''' </summary>
     Public Shared Function NeedsProxy(ByVal url As String) As Boolean
-        WP = Nothing
+        SharedProxy = Nothing
         If SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAEkARQBQAGEAcgBhAG0AZQB0AGUAcgBzAA==")) = "1" Then
-            WP = System.Net.WebRequest.GetSystemWebProxy()
-            WP.Credentials = System.Net.CredentialCache.DefaultCredentials
+            SharedProxy = System.Net.WebRequest.GetSystemWebProxy()
+            SharedProxy.Credentials = System.Net.CredentialCache.DefaultCredentials
         ElseIf SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AE4AZQBlAGQAZQBkAA==")) = "1" Then
-            WP = New System.Net.WebProxy(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFMAZQByAHYAZQByAA==")), CInt(SettingManager.GetApplicationSettingDbl(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAbwByAHQA"))))
+            SharedProxy = New System.Net.WebProxy(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFMAZQByAHYAZQByAA==")), CInt(SettingManager.GetApplicationSettingDbl(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAbwByAHQA"))))
             If SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAHIAbgBhAG0AZQA=")) <> "" Then
-                WP.Credentials = New System.Net.NetworkCredential(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAHIAbgBhAG0AZQA=")), SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAYQBzAHMAVwBvAHIAZAA=")), SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AEQAbwBtAGEAaQBuAA==")))
+                SharedProxy.Credentials = New System.Net.NetworkCredential(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFUAcwBlAHIAbgBhAG0AZQA=")), SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AFAAYQBzAHMAVwBvAHIAZAA=")), SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("UAByAG8AeAB5AEQAbwBtAGEAaQBuAA==")))
             End If
         End If
-        Return WP IsNot Nothing AndAlso Not WP.IsBypassed(New Uri(url))
+        Return SharedProxy IsNot Nothing AndAlso Not SharedProxy.IsBypassed(New Uri(url))
     End Function
 
     ''' <summary>
@@ -29,7 +29,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerCheckUser.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerCheckUser(username, password, data))
@@ -56,7 +56,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerCheckUserComputer.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerCheckUserComputer(username, password, computerName))
@@ -88,7 +88,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerGetComputerInfo.getcomputerinfowsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerGetComputerInfo(username, password, computerName)
@@ -105,7 +105,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerListComputer.restorewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerListComputer(username, password)
@@ -122,7 +122,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerListDir.restorewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerListDir(username, password, computerName)
@@ -139,7 +139,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerListFiles.listfileswsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerListFiles(username, password, computerName, dirId)
@@ -156,7 +156,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerListVersions.listversionsswsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerListVersions(username, password, computerName, fileId)
@@ -174,7 +174,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerBlockReceive.blockwsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerBlockReceive(username, password, computerName, fileHashCode, versionId, blockNumber)
@@ -191,7 +191,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerCheckPassphrase.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerCheckPassphrase(username, password, computerName, encryptedComputerName))
@@ -226,7 +226,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerRegisterPassphrase.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerRegisterPassphrase(username, password, computerName, encryptedComputerName))
@@ -256,7 +256,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerDeleteDir.dirwsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerDeleteDir(username, password, computerName, dirId, dirName))
@@ -292,7 +292,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerPurgeFile.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             If CInt(service.ServerPurgeFile(username, password, computerName, fileId, fileName, versionsToKeep)) = 1 Then
@@ -313,7 +313,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerListDeletedFiles.ListDeletedFileswsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Return service.ServerListDeletedFiles(username, password, computerName)
@@ -329,7 +329,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerEraseDeletedFiles.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             If CInt(service.ServerEraseDeletedFiles(username, password, computerName)) = 1 Then
@@ -350,7 +350,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerDeleteFile.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerDeleteFile(username, password, computerName, fileId, fileName))
@@ -382,7 +382,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerUndeleteFile.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerUndeleteFile(username, password, computerName, fileId, fileName))
@@ -411,7 +411,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerProtectFile.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerProtectFile(username, password, computerName, fileId, fileName))
@@ -443,7 +443,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerUnprotectFile.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             Select Case CInt(service.ServerUnprotectFile(username, password, computerName, fileId, fileName))

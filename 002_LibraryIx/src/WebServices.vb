@@ -17,7 +17,7 @@ Partial Public Class WebServices
             ' The proxy must be assigned before the web method is invoked. Setting it after the
             ' call has no effect on that request.
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             ' Arguments are positional and must match the web method's order: username, password,
@@ -88,7 +88,7 @@ Partial Public Class WebServices
             ' The check runs against the client's URL, so pointing the client at a different
             ' endpoint can change whether the proxy is used.
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             ' Argument order is username, password, then computer name.
@@ -124,7 +124,7 @@ Partial Public Class WebServices
             Dim service As New webservice.ServerChangePassword.filewsdl
 
             If NeedsProxy(service.Url.ToString) Then
-                service.Proxy = WP
+                service.Proxy = SharedProxy
             End If
 
             ' The fourth argument is the new password and the second is the current one. The
