@@ -110,9 +110,6 @@ Partial Public Class WebServices
         UndefinedServerError = 110
     End Enum
 
-    ''' <summary>
-    ''' Callers test the values 0, 30 and 100.
-    ''' </summary>
     Public Enum ServerCheckPassphraseReturnCode As Integer
         Ok = 0
         ServerErrorCheckComputer = 2
@@ -131,9 +128,6 @@ Partial Public Class WebServices
         UndefinedServerError = 110
     End Enum
 
-    ''' <summary>
-    ''' Callers test the values 0, 30, 40 and 100.
-    ''' </summary>
     Public Enum ServerDeleteDirReturnCode As Integer
         Ok = 0
         ServerErrorCheckUsername = 3

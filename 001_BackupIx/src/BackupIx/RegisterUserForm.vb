@@ -14,7 +14,7 @@ Public Class RegisterUserForm
     Private Sub CancButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancButton.Click
         Dim reply As MsgBoxResult
         ' Style 4 is MsgBoxStyle.YesNo, and only a Yes reply closes the form.
-        reply = MsgBox(StringDecoder.DecodeBase64Unicode("RQB0AGUAcwAgAHYAbwB1AHMAIABzAPsAcgAgAGQAZQAgAHYAbwB1AGwAbwBpAHIAIABhAG4AbgB1AGwAZQByACAAPwA="), 4)
+        reply = MsgBox(StringDecoder.DecodeBase64Unicode("RQB0AGUAcwAgAHYAbwB1AHMAIABzAPsAcgAgAGQAZQAgAHYAbwB1AGwAbwBpAHIAIABhAG4AbgB1AGwAZQByACAAPwA="), MsgBoxStyle.YesNo)
         If reply = MsgBoxResult.Yes Then
             Me.Close()
         End If
@@ -50,7 +50,7 @@ Public Class RegisterUserForm
             Dim reply As MsgBoxResult
             ' Style 48 is MsgBoxStyle.Exclamation, and after this message the method still goes on
             ' to registration.
-            reply = MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAcQB1AGUAIAB2AG8AdAByAGUAIABjAG8AbgBuAGUAeABpAG8AbgAgAGkAbgB0AGUAcgBuAGUAdAAgAGYAbwBuAGMAdABpAG8AbgBuAGUALgA="), 48)
+            reply = MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAcQB1AGUAIAB2AG8AdAByAGUAIABjAG8AbgBuAGUAeABpAG8AbgAgAGkAbgB0AGUAcgBuAGUAdAAgAGYAbwBuAGMAdABpAG8AbgBuAGUALgA="), MsgBoxStyle.Exclamation)
         End If
 
         Dim ret2 As WebServices.ServerRegisterComputerReturnCode
@@ -65,16 +65,16 @@ Public Class RegisterUserForm
             Me.Close()
             My.Forms.PassPhraseForm.Show()
         ElseIf ret2 = WebServices.ServerRegisterComputerReturnCode.WebserviceAccessFailed Then
-            MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAcQB1AGUAIAB2AG8AdAByAGUAIABjAG8AbgBuAGUAeABpAG8AbgAgAGkAbgB0AGUAcgBuAGUAdAAgAGYAbwBuAGMAdABpAG8AbgBuAGUALgA="), 48)
+            MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAHMAZQAgAGMAbwBuAG4AZQBjAHQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgAuACAAVgBlAHUAaQBsAGwAZQB6ACAAdgDpAHIAaQBmAGkAZQByACAAcQB1AGUAIAB2AG8AdAByAGUAIABjAG8AbgBuAGUAeABpAG8AbgAgAGkAbgB0AGUAcgBuAGUAdAAgAGYAbwBuAGMAdABpAG8AbgBuAGUALgA="), MsgBoxStyle.Exclamation)
         Else
-            MsgBox(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbAAnAGUAbgByAGUAZwBpAHMAdAByAGUAbQBlAG4AdAAuAA=="), 48)
+            MsgBox(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbAAnAGUAbgByAGUAZwBpAHMAdAByAGUAbQBlAG4AdAAuAA=="), MsgBoxStyle.Exclamation)
         End If
 
     End Sub
 
     Private Sub buttonCancel_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim reply As MsgBoxResult
-        reply = MsgBox(StringDecoder.DecodeBase64Unicode("RQB0AGUAcwAgAHYAbwB1AHMAIABzAPsAcgAgAGQAZQAgAHYAbwB1AGwAbwBpAHIAIABhAG4AbgB1AGwAZQByACAAPwA="), 4)
+        reply = MsgBox(StringDecoder.DecodeBase64Unicode("RQB0AGUAcwAgAHYAbwB1AHMAIABzAPsAcgAgAGQAZQAgAHYAbwB1AGwAbwBpAHIAIABhAG4AbgB1AGwAZQByACAAPwA="), MsgBoxStyle.YesNo)
         If reply = MsgBoxResult.Yes Then
             Me.Close()
         End If

@@ -28,13 +28,13 @@ Partial Module BackupHelpers
             Dim PassPhraseCrypted As String = Utilities.byte2hex(PassPhraseBinCrypted)
             Dim ret As WebServices.ServerCheckPassphraseReturnCode = WebServices.ServerCheckPassphrase(Username, Password, computerName, PassPhraseCrypted)
             Select Case ret
-                Case 0
+                Case WebServices.ServerCheckPassphraseReturnCode.Ok
                     Return True
-                Case 30
+                Case WebServices.ServerCheckPassphraseReturnCode.ServerErrorWrongPassphrase
                     ' Code 30 clears the stored passphrase and falls through to the prompt below
                     ' instead of returning.
                     manager.SetComputerPassphrase(computerName, "")
-                Case 100
+                Case WebServices.ServerCheckPassphraseReturnCode.WebserviceAccessFailed
                     MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDoAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA="), MsgBoxStyle.Critical)
                     Return False
                 Case Else
@@ -70,16 +70,16 @@ Partial Module BackupHelpers
         Dim PassPhraseCrypted2 As String = Utilities.byte2hex(PassPhraseBinCrypted2)
         Dim ret2 As WebServices.ServerCheckPassphraseReturnCode = WebServices.ServerCheckPassphrase(Username2, Password2, computerName, PassPhraseCrypted2)
         Select Case ret2
-            Case 0
+            Case WebServices.ServerCheckPassphraseReturnCode.Ok
                 ' The new passphrase is saved only after the server accepts it, so a rejected
                 ' entry never replaces the stored one.
                 manager.SetComputerPassphrase(computerName, newPassPhrase)
                 Return True
             ' After a fresh entry, code 30 returns False rather than prompting again.
-            Case 30
+            Case WebServices.ServerCheckPassphraseReturnCode.ServerErrorWrongPassphrase
                 MsgBox(StringDecoder.DecodeBase64Unicode("TABhACAAYwBsAOkAIABkAGUAIABjAHIAeQBwAHQAYQBnAGUAIABlAHMAdAAgAGkAbgBjAG8AcgByAGUAYwB0AGUA"), MsgBoxStyle.Critical)
                 Return False
-            Case 100
+            Case WebServices.ServerCheckPassphraseReturnCode.WebserviceAccessFailed
                 MsgBox(StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAJwBhAGMAYwDoAGQAZQByACAAYQB1ACAAcwBlAHIAdgBlAHUAcgA="), MsgBoxStyle.Critical)
                 Return False
             Case Else
@@ -142,18 +142,18 @@ Partial Module BackupHelpers
             ' encrypted path.
             ret = WebServices.ServerDeleteDir(Username, Password, Id, DirCrypted)
             Select Case ret
-                Case 0
+                Case WebServices.ServerDeleteDirReturnCode.Ok
                     SetStatusText(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGEAIADpAHQA6QAgAHMAdQBwAHAAcgBpAG0A6QA="))
                     ' On success the node is greyed and renamed to a fixed marker instead of being
                     ' removed, so the tree keeps its structure.
                     My.Forms.RestoreForm.DirTreeView.SelectedNode.ForeColor = Color.LightGray
                     My.Forms.RestoreForm.DirTreeView.SelectedNode.Name = StringDecoder.DecodeBase64Unicode("RABFAEwARQBUAEUARAA=")
                     My.Forms.RestoreForm.DirTreeView.Refresh()
-                Case 40
+                Case WebServices.ServerDeleteDirReturnCode.ServerErrorDirHasFiles
                     SetStatusText(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGMAbwBuAHQAaQBlAG4AdAAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACwAIABpAGwAIABuAGUAIABwAGUAdQB0ACAAcABhAHMAIADqAHQAcgBlACAAcwB1AHAAcAByAGkAbQDpAA=="))
-                Case 30
+                Case WebServices.ServerDeleteDirReturnCode.ServerErrorDirHasFolders
                     SetStatusText(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAGMAbwBuAHQAaQBlAG4AdAAgAGQAZQBzACAAcwBvAHUAcwAtAHIA6QBwAGUAcgB0AG8AaQByAGUAcwAsACAAaQBsACAAbgBlACAAcABlAHUAdAAgAHAAYQBzACAA6gB0AHIAZQAgAHMAdQBwAHAAcgBpAG0A6QA="))
-                Case 100
+                Case WebServices.ServerDeleteDirReturnCode.WebserviceAccessFailed
                     SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABkAGUAIABjAG8AbgBuAGUAeABpAG8AbgA="))
                 Case Else
                     SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcwB1AHAAcAByAGUAcwBpAG8AbgAgAGQAdQAgAHIA6QBwAGUAcgB0AG8AaQByAGUA"))
