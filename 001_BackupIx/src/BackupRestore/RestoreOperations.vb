@@ -12,27 +12,25 @@ Module RestoreOperations
     ''' exception is raised. Failures in individual files or subfolders further down are only
     ''' logged.
     ''' </summary>
-    Public Function RestoreBackup(ByVal remoteDir As String, ByVal remoteDirId As Long, ByVal localDir As String, ByVal deviceName As String) As Boolean
+    Public Function RestoreBackup(ByVal computerName As String, ByVal dirId As Long, ByVal localDir As String, ByVal dirName As String) As Boolean
         Try
             If Not SelectRestoreDirectory(localDir) Then
                 Return False
             End If
-            ' The device name is appended as a last path component only when the chosen folder
-            ' doesn't already end with it, so picking the device's own folder doesn't nest it
-            ' twice. If deviceName is Nothing, reading its Length throws and the Catch returns
+            ' The folder name is appended as a last path component only when the chosen folder
+            ' doesn't already end with it, so picking the folder's own copy doesn't nest it
+            ' twice. If dirName is Nothing, reading its Length throws and the Catch returns
             ' False.
-            If Right(localDir, deviceName.Length) <> deviceName Then
-                Dim ext As String = "XAA="
-                Dim texte As String = StringDecoder.DecodeBase64Unicode(ext)
-                localDir = localDir + texte + deviceName
+            If Right(localDir, dirName.Length) <> dirName Then
+                localDir = localDir + StringDecoder.DecodeBase64Unicode("XAA=") + dirName
             End If
             Dim localUsername As String = UserInfos.GetLocalUsername
             Dim localPassword As String = UserInfos.GetLocalPassword
-            Dim remoteDirs As webservice.ServerListDir.Directory() = WebServices.ServerListDir(localUsername, localPassword, remoteDir)
+            Dim remoteDirs As webservice.ServerListDir.Directory() = WebServices.ServerListDir(localUsername, localPassword, computerName)
             ' Passing True here makes RestoreFiles ask before overwriting any local file that
             ' already exists.
-            If Not RestoreDirectories(remoteDirs, True, remoteDir, remoteDirId, localDir) Then
-                Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==") + deviceName)
+            If Not RestoreDirectories(remoteDirs, True, computerName, dirId, localDir) Then
+                Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==") + dirName)
                 Return False
             End If
             Return True
@@ -44,11 +42,9 @@ Module RestoreOperations
     Private Function SelectRestoreDirectory(ByRef selectedRestoreDir As String) As Boolean
         Try
             Dim rationnalRestoreDir As String = ""
-            Dim ext As String = "UwDpAGwAZQBjAHQAaQBvAG4AbgBlAHoAIABsAGUAIAByAOkAcABlAHIAdABvAGkAcgBlACAAbwD5ACAAbABlAHMAIABmAGkAYwBoAGkAZQByAHMAIABzAGUAcgBvAG4AdAAgAHIAZQBzAHQAYQB1AHIA6QBzAA=="
-            Dim texte As String = StringDecoder.DecodeBase64Unicode(ext)
             ' The current localDir is offered as the starting folder. On cancel localDir is left
             ' unchanged and the restore is abandoned.
-            If SettingsBinder.BrowseForFolder(texte, selectedRestoreDir, rationnalRestoreDir) Then
+            If SettingsBinder.BrowseForFolder(StringDecoder.DecodeBase64Unicode("UwDpAGwAZQBjAHQAaQBvAG4AbgBlAHoAIABsAGUAIAByAOkAcABlAHIAdABvAGkAcgBlACAAbwD5ACAAbABlAHMAIABmAGkAYwBoAGkAZQByAHMAIABzAGUAcgBvAG4AdAAgAHIAZQBzAHQAYQB1AHIA6QBzAA=="), selectedRestoreDir, rationnalRestoreDir) Then
                 selectedRestoreDir = rationnalRestoreDir
                 Return True
             Else
@@ -59,23 +55,19 @@ Module RestoreOperations
         End Try
     End Function
 
-    ''' <summary>
-    ''' dir is the server path, used for the listings and the name passphrase. remoteDir is the
-    ''' local folder being filled.
-    ''' </summary>
-    Private Function RestoreDirectories(ByVal remoteDirs() As webservice.ServerListDir.Directory, ByVal backupSelected As Boolean, ByVal dir As String, ByVal parentDirId As Long, ByVal remoteDir As String) As Boolean
+    Private Function RestoreDirectories(ByVal remoteDirs() As webservice.ServerListDir.Directory, ByVal askBeforeOverwrite As Boolean, ByVal computerName As String, ByVal parentDirId As Long, ByVal localDir As String) As Boolean
         Try
             ' An existing local folder is reused as it is. Only a missing one is created.
-            If Not IO.Directory.Exists(remoteDir) Then
-                If IO.Directory.CreateDirectory(remoteDir) Is Nothing Then
-                    Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGMAcgDpAGUAcgAgAGwAZQAgAHIA6QBwAGUAcgB0AG8AaQByAGUAIAA=") + remoteDir)
+            If Not IO.Directory.Exists(localDir) Then
+                If IO.Directory.CreateDirectory(localDir) Is Nothing Then
+                    Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("SQBtAHAAbwBzAHMAaQBiAGwAZQAgAGQAZQAgAGMAcgDpAGUAcgAgAGwAZQAgAHIA6QBwAGUAcgB0AG8AaQByAGUAIAA=") + localDir)
                     Return False
                 End If
             End If
-            Utilities.Log(StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringDecoder.DecodeBase64Unicode("UgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZABlAHMAIABmAGkAYwBoAGkAZQByAHMAIABkAHUAIAByAOkAcABlAHIAdABvAGkAcgBlACAA") + remoteDir)
+            Utilities.Log(StringDecoder.DecodeBase64Unicode("RABFAEIAVQBHAA=="), StringDecoder.DecodeBase64Unicode("UgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZABlAHMAIABmAGkAYwBoAGkAZQByAHMAIABkAHUAIAByAOkAcABlAHIAdABvAGkAcgBlACAA") + localDir)
             ' A file failure is only logged, so the subfolders below are still restored.
-            If Not RestoreFiles(backupSelected, dir, parentDirId, remoteDir) Then
-                Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIABkAGUAcwAgAGYAaQBjAGgAaQBlAHIAcwAgAGQAdQAgAHIA6QBwAGUAcgB0AG8AaQByAGUAIAA=") + remoteDir)
+            If Not RestoreFiles(askBeforeOverwrite, computerName, parentDirId, localDir) Then
+                Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIABkAGUAcwAgAGYAaQBjAGgAaQBlAHIAcwAgAGQAdQAgAHIA6QBwAGUAcgB0AG8AaQByAGUAIAA=") + localDir)
             End If
             For Each childDir As webservice.ServerListDir.Directory In remoteDirs
                 ' The same flat array is passed down at every level. Only entries whose
@@ -87,18 +79,16 @@ Module RestoreOperations
                 ' Names are stored as hex text of Rijndael ciphertext. An exception while
                 ' decrypting ends this whole level through the Catch, and the function returns
                 ' False.
-                Dim clearDirName As String = Utilities.byte2string(SymetricEncryption.decryptRijndaelWithPassPhrase(UserInfos.GetComputerNamePassphrase(dir), Utilities.hex2byte(childDir.dirName)))
+                Dim clearDirName As String = Utilities.byte2string(SymetricEncryption.decryptRijndaelWithPassPhrase(UserInfos.GetComputerNamePassphrase(computerName), Utilities.hex2byte(childDir.dirName)))
                 ' Decrypted names come from the server. Any name that isn't a single plain
                 ' component is skipped without logging, so nothing is written outside localDir.
                 If Not IsSinglePathComponent(clearDirName) Then
                     Continue For
                 End If
-                Dim ext As String = "XAA="
-                Dim texte As String = StringDecoder.DecodeBase64Unicode(ext)
                 ' A failed subfolder is logged and the loop moves on to its siblings. This level
                 ' still returns True.
-                If Not RestoreDirectories(remoteDirs, backupSelected, dir, childDir.dirId, remoteDir + texte + clearDirName) Then
-                    Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==") + remoteDir)
+                If Not RestoreDirectories(remoteDirs, askBeforeOverwrite, computerName, childDir.dirId, localDir + StringDecoder.DecodeBase64Unicode("XAA=") + clearDirName) Then
+                    Utilities.Log(StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA=="), StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABwAGUAbgBkAGEAbgB0ACAAbABhACAAcgBlAHMAdABvAHIAYQB0AGkAbwBuACAAZAB1ACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==") + localDir)
                 End If
             Next
         Catch
@@ -108,14 +98,14 @@ Module RestoreOperations
     End Function
 
     ''' <summary>
-    ''' restoreFilesDone decides whether an existing local file is overwritten only after a Yes, or
-    ''' always.
+    ''' askBeforeOverwrite decides whether an existing local file is overwritten only after a Yes,
+    ''' or always.
     ''' </summary>
-    Private Function RestoreFiles(ByVal restoreFilesDone As Boolean, ByVal remoteDir As String, ByVal remoteDirId As Long, ByVal localDir As String) As Boolean
+    Private Function RestoreFiles(ByVal askBeforeOverwrite As Boolean, ByVal computerName As String, ByVal dirId As Long, ByVal localDir As String) As Boolean
         Dim numberOfBlocks As Integer
         Dim selectedVersion As Long
         Try
-            Dim remoteFiles As webservice.ServerListFiles.File() = WebServices.ServerListFiles(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), remoteDir, remoteDirId)
+            Dim remoteFiles As webservice.ServerListFiles.File() = WebServices.ServerListFiles(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), computerName, dirId)
             Dim clearFileName As String = ""
             Dim remoteFileCompression As String = ""
             Dim remoteFileEncryption As String = ""
@@ -124,40 +114,31 @@ Module RestoreOperations
             For Each remoteFile As webservice.ServerListFiles.File In remoteFiles
                 ' Compute file name
                 Dim serverFileId As Long = remoteFile.fileId
-                ' The passphrase depends on the server path, so names must be decrypted with the
-                ' same path they were listed under.
-                clearFileName = Utilities.byte2string(SymetricEncryption.decryptRijndaelWithPassPhrase(UserInfos.GetComputerNamePassphrase(remoteDir), Utilities.hex2byte(remoteFile.fileName)))
+                ' The passphrase belongs to the computer, so names are decrypted with the
+                ' passphrase of the computer they were listed under.
+                clearFileName = Utilities.byte2string(SymetricEncryption.decryptRijndaelWithPassPhrase(UserInfos.GetComputerNamePassphrase(computerName), Utilities.hex2byte(remoteFile.fileName)))
                 If Not IsSinglePathComponent(clearFileName) Then
                     Continue For
                 End If
                 ' The ByRef outputs are set only on success. On failure the file is skipped, so
                 ' values left over from the previous file are never used for this one.
-                If LoadVersionInfo(remoteDir, serverFileId, selectedVersion, remoteFileCompression, remoteFileEncryption, remoteFileHash, numberOfBlocks) Then
-                    If restoreFilesDone Then
-                        Dim ext As String = "XAA="
-                        Dim texte As String = StringDecoder.DecodeBase64Unicode(ext)
-                        Dim clearLocalFilePath As String = localDir + texte + clearFileName
+                If LoadVersionInfo(computerName, serverFileId, selectedVersion, remoteFileCompression, remoteFileEncryption, remoteFileHash, numberOfBlocks) Then
+                    If askBeforeOverwrite Then
+                        Dim clearLocalFilePath As String = localDir + StringDecoder.DecodeBase64Unicode("XAA=") + clearFileName
                         If IO.File.Exists(clearLocalFilePath) Then
-                            ext = "TABlACAAZgBpAGMAaABpAGUAcgAgAA=="
-                            texte = StringDecoder.DecodeBase64Unicode(ext)
-                            ext = "IABlAHgAaQBzAHQAZQAuACAAVgBvAHUAbABlAHoALQB2AG8AdQBzACAAbAAnAOkAYwByAGEAcwBlAHIAIABhAHYAZQBjACAAbABlACAAZgBpAGMAaABpAGUAcgAgAHIAZQBzAHQAYQB1AHIA6QAgAD8A"
-                            Dim texteaffich3 As String = StringDecoder.DecodeBase64Unicode(ext)
-                            Dim treMessage As String = texte + clearFileName + texteaffich3
-                            ext = "QwBvAG4AZgBpAHIAbQBhAHQAaQBvAG4A"
-                            texte = StringDecoder.DecodeBase64Unicode(ext)
                             ' Answering No skips only this file. The loop carries on with the
                             ' rest.
-                            overwriteAnswer = MsgBox(treMessage, MsgBoxStyle.YesNo, texte)
+                            overwriteAnswer = MsgBox(StringDecoder.DecodeBase64Unicode("TABlACAAZgBpAGMAaABpAGUAcgAgAA==") + clearFileName + StringDecoder.DecodeBase64Unicode("IABlAHgAaQBzAHQAZQAuACAAVgBvAHUAbABlAHoALQB2AG8AdQBzACAAbAAnAOkAYwByAGEAcwBlAHIAIABhAHYAZQBjACAAbABlACAAZgBpAGMAaABpAGUAcgAgAHIAZQBzAHQAYQB1AHIA6QAgAD8A"), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode("QwBvAG4AZgBpAHIAbQBhAHQAaQBvAG4A"))
                             If overwriteAnswer = MsgBoxResult.Yes Then
                                 ' The result of the restore is not checked here, so a failed file
                                 ' never makes RestoreFiles return False.
-                                RestoreFileVersion(remoteDir, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
+                                RestoreFileVersion(computerName, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
                             End If
                         Else
-                            RestoreFileVersion(remoteDir, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
+                            RestoreFileVersion(computerName, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
                         End If
                     Else
-                        RestoreFileVersion(remoteDir, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
+                        RestoreFileVersion(computerName, clearFileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression)
                     End If
                 End If
             Next
@@ -183,7 +164,7 @@ Module RestoreOperations
         Return name.IndexOfAny(IO.Path.GetInvalidFileNameChars()) < 0
     End Function
 
-    Public Function StartRestore(ByVal serverVersionId As Long, ByVal fileDir As String, ByVal fileName As String, ByVal fileDirId As Long, ByVal localDir As String, ByVal deviceName As String) As Boolean
+    Public Function StartRestore(ByVal dirId As Long, ByVal dirPath As String, ByVal localDir As String, ByVal fileId As Long, ByVal fileName As String, ByVal computerName As String) As Boolean
         Dim numberOfBlocks As Integer
         Dim selectedVersion As Long
         Try
@@ -192,14 +173,14 @@ Module RestoreOperations
             Dim remoteFileHash As String = ""
             ' Version info is fetched before any dialog, so a file with no versions fails without
             ' prompting.
-            If Not LoadVersionInfo(deviceName, fileDirId, selectedVersion, remoteFileCompression, remoteFileEncryption, remoteFileHash, numberOfBlocks) Then
+            If Not LoadVersionInfo(computerName, fileId, selectedVersion, remoteFileCompression, remoteFileEncryption, remoteFileHash, numberOfBlocks) Then
                 Return False
             End If
             ' Restore file
-            If Not ChooseRestoreTarget(fileName, localDir) Then
+            If Not ChooseRestoreTarget(localDir, fileName) Then
                 Return False
             End If
-            If Not RestoreFileVersion(deviceName, localDir, fileName, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression) Then
+            If Not RestoreFileVersion(computerName, fileName, localDir, selectedVersion, remoteFileHash, numberOfBlocks, remoteFileCompression) Then
                 Return False
             End If
             Return True
@@ -209,10 +190,10 @@ Module RestoreOperations
     End Function
 
     ''' <summary>
-    ''' The two ByRef parameters come back crossed. selectedDirName gets the file name part and
-    ''' selectedFileName gets the folder part. StartRestore depends on this order.
+    ''' selectedDirName comes in as the starting folder and goes back as the chosen folder;
+    ''' selectedFileName comes in as the suggested name and goes back as the chosen one.
     ''' </summary>
-    Public Function ChooseRestoreTarget(ByRef selectedFileName As String, ByRef selectedDirName As String) As Boolean
+    Public Function ChooseRestoreTarget(ByRef selectedDirName As String, ByRef selectedFileName As String) As Boolean
         Try
             RestoreForm.RestoreSaveFileDiaLog.Filter = StringDecoder.DecodeBase64Unicode("QQBsAGwAIABmAGkAbABlAHMAIAAoACoALgAqACkAfAAqAC4AKgA=")
             RestoreForm.RestoreSaveFileDiaLog.FilterIndex = 1
@@ -222,8 +203,8 @@ Module RestoreOperations
             ' The dialog's own prompts are turned off because the loop below asks about existing
             ' files and missing folders itself.
             RestoreForm.RestoreSaveFileDiaLog.OverwritePrompt = False
-            RestoreForm.RestoreSaveFileDiaLog.InitialDirectory = selectedFileName
-            RestoreForm.RestoreSaveFileDiaLog.FileName = selectedDirName
+            RestoreForm.RestoreSaveFileDiaLog.InitialDirectory = selectedDirName
+            RestoreForm.RestoreSaveFileDiaLog.FileName = selectedFileName
             Dim errorMessage As Boolean = False
             Dim DRESULT As MsgBoxResult
             ' The loop ends only when errorMessage is True. That happens on cancel, when an
@@ -233,32 +214,25 @@ Module RestoreOperations
                 If RestoreForm.RestoreSaveFileDiaLog.ShowDialog() <> DialogResult.OK Then
                     ' Cancel still returns True but leaves the name empty. RestoreFileVersion then
                     ' returns False because the file name is empty.
-                    selectedDirName = ""
+                    selectedFileName = ""
                     errorMessage = True
                 Else
-                    selectedDirName = Utilities.GetFileName(RestoreForm.RestoreSaveFileDiaLog.FileName)
-                    selectedFileName = Utilities.GetFilePath(RestoreForm.RestoreSaveFileDiaLog.FileName)
-                    If selectedDirName = "" Or selectedFileName = "" Then
-                        Dim ext As String = "QQB0AHQAZQBuAHQAaQBvAG4ALAAgAHYAbwB1AHMAIABuACcAYQB2AGUAegAgAHAAYQBzACAAaQBuAGQAaQBxAHUA6QAgAHUAbgAgAG4AbwBtACAAZABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAG8AdQAgAGQAZQAgAGYAaQBjAGgAaQBlAHIAIAB2AGEAbABpAGQAZQAuAA=="
-                        Dim ext2 As String = "QQB0AHQAZQBuAHQAaQBvAG4A"
-                        MsgBox(StringDecoder.DecodeBase64Unicode(ext), MsgBoxStyle.Exclamation, StringDecoder.DecodeBase64Unicode(ext2))
+                    selectedFileName = Utilities.GetFileName(RestoreForm.RestoreSaveFileDiaLog.FileName)
+                    selectedDirName = Utilities.GetFilePath(RestoreForm.RestoreSaveFileDiaLog.FileName)
+                    If selectedFileName = "" Or selectedDirName = "" Then
+                        MsgBox(StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4ALAAgAHYAbwB1AHMAIABuACcAYQB2AGUAegAgAHAAYQBzACAAaQBuAGQAaQBxAHUA6QAgAHUAbgAgAG4AbwBtACAAZABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAG8AdQAgAGQAZQAgAGYAaQBjAGgAaQBlAHIAIAB2AGEAbABpAGQAZQAuAA=="), MsgBoxStyle.Exclamation, StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4A"))
                         errorMessage = False
                     ElseIf IO.File.Exists(RestoreForm.RestoreSaveFileDiaLog.FileName) Then
-                        Dim ext As String = "QQB0AHQAZQBuAHQAaQBvAG4AIABsAGUAIABmAGkAYwBoAGkAZQByACAAZQB4AGkAcwB0AGUAIABkAOkAagDgACwAIAB2AG8AdQBsAGUAegAtAHYAbwB1AHMAIABsACcA6QBjAHIAYQBzAGUAcgAgAD8A"
-                        Dim ext2 As String = "QQB0AHQAZQBuAHQAaQBvAG4A"
-                        DRESULT = MsgBox(StringDecoder.DecodeBase64Unicode(ext), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode(ext2))
+                        DRESULT = MsgBox(StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4AIABsAGUAIABmAGkAYwBoAGkAZQByACAAZQB4AGkAcwB0AGUAIABkAOkAagDgACwAIAB2AG8AdQBsAGUAegAtAHYAbwB1AHMAIABsACcA6QBjAHIAYQBzAGUAcgAgAD8A"), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4A"))
                         If DRESULT = MsgBoxResult.Yes Then
                             errorMessage = True
                         Else
                             errorMessage = False
                         End If
-                    ElseIf Not IO.Directory.Exists(selectedFileName) Then
-                        Dim texte As String = StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==")
-                        Dim texteaffich3 As String = StringDecoder.DecodeBase64Unicode("IABuACcAZQB4AGkAcwB0AGUAIABwAGEAcwAuACAAVgBvAHUAbABlAHoALQB2AG8AdQBzACAAcQB1ACcAaQBsACAAcwBvAGkAdAAgAGMAcgDpAOkAIABhAHUAdABvAG0AYQB0AGkAcQB1AGUAbQBlAG4AdAAgAD8A")
-                        Dim ext2 As String = "QQB0AHQAZQBuAHQAaQBvAG4A"
-                        DRESULT = MsgBox(texte + selectedFileName + texteaffich3, MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode(ext2))
+                    ElseIf Not IO.Directory.Exists(selectedDirName) Then
+                        DRESULT = MsgBox(StringDecoder.DecodeBase64Unicode("TABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAA==") + selectedDirName + StringDecoder.DecodeBase64Unicode("IABuACcAZQB4AGkAcwB0AGUAIABwAGEAcwAuACAAVgBvAHUAbABlAHoALQB2AG8AdQBzACAAcQB1ACcAaQBsACAAcwBvAGkAdAAgAGMAcgDpAOkAIABhAHUAdABvAG0AYQB0AGkAcQB1AGUAbQBlAG4AdAAgAD8A"), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4A"))
                         If DRESULT = MsgBoxResult.Yes Then
-                            IO.Directory.CreateDirectory(selectedFileName)
+                            IO.Directory.CreateDirectory(selectedDirName)
                             errorMessage = True
                         Else
                             errorMessage = False
@@ -274,7 +248,7 @@ Module RestoreOperations
         End Try
     End Function
 
-    Public Function RestoreFileVersion(ByVal remoteDir As String, ByVal fileName As String, ByVal curLocalDir As String, ByVal serverVersionId As Long, ByVal remoteFileHash As String, ByVal numberOfBlocks As Integer, ByVal compression As String) As Boolean
+    Public Function RestoreFileVersion(ByVal computerName As String, ByVal fileName As String, ByVal curLocalDir As String, ByVal serverVersionId As Long, ByVal remoteFileHash As String, ByVal numberOfBlocks As Integer, ByVal compression As String) As Boolean
         Try
             ' An empty name is the result of a cancelled save dialog.
             If fileName = "" Then
@@ -292,7 +266,7 @@ Module RestoreOperations
             currentRestoreEngine.fileVersionHash = remoteFileHash
             currentRestoreEngine.numberOfBlocks = numberOfBlocks
             currentRestoreEngine.compression = compression
-            Dim restoreOk As Boolean = CBool(currentRestoreEngine.RestoreFile(remoteDir))
+            Dim restoreOk As Boolean = CBool(currentRestoreEngine.RestoreFile(computerName))
             ' The bar is hidden only on a normal return. An exception skips this line.
             RestoreForm.RestoreFormProgressBar.Visible = False
             Return restoreOk
@@ -301,9 +275,9 @@ Module RestoreOperations
         End Try
     End Function
 
-    Public Function LoadVersionInfo(ByVal remoteDir As String, ByVal serverVersionId As Long, ByRef selectedVersion As Long, ByRef compression As String, ByRef encryption As String, ByRef fileHashCode As String, ByRef numberOfBlocks As Integer) As Boolean
+    Public Function LoadVersionInfo(ByVal computerName As String, ByVal fileId As Long, ByRef selectedVersion As Long, ByRef compression As String, ByRef encryption As String, ByRef fileHashCode As String, ByRef numberOfBlocks As Integer) As Boolean
         Try
-            Dim version As webservice.ServerListVersions.Version = FindLatestVersion(serverVersionId, remoteDir)
+            Dim version As webservice.ServerListVersions.Version = FindLatestVersion(fileId, computerName)
             If version Is Nothing Then
                 Return False
             End If
@@ -320,11 +294,11 @@ Module RestoreOperations
         End Try
     End Function
 
-    Public Function FindLatestVersion(ByVal fileId As Long, ByRef remoteDir As String) As webservice.ServerListVersions.Version
+    Public Function FindLatestVersion(ByVal fileId As Long, ByRef computerName As String) As webservice.ServerListVersions.Version
         Dim latestVersion As webservice.ServerListVersions.Version
         Dim versions As webservice.ServerListVersions.Version()
         Try
-            versions = WebServices.ServerListVersions(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), remoteDir, fileId)
+            versions = WebServices.ServerListVersions(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), computerName, fileId)
             latestVersion = Nothing
             ' The highest versionNumber wins, and on a tie the first one listed is kept. For
             ' example, numbers 1, 3, 2 give 3. An empty list returns Nothing, which

@@ -32,11 +32,11 @@ Partial Module BackupHelpers
         End If
     End Sub
 
-    Public Sub RefreshFileList(ByVal path As String)
+    Public Sub RefreshFileList(ByVal computerName As String)
         SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzAC4ALgAuAA=="))
         ' The status text is set before and after this call, so the second message appears only
         ' once the list is filled.
-        Dim loaded As Boolean = PopulateServerFiles(path, My.Forms.RestoreForm.FileListView, My.Forms.RestoreForm.DirTreeView.SelectedNode)
+        Dim loaded As Boolean = PopulateServerFiles(computerName, My.Forms.RestoreForm.FileListView, My.Forms.RestoreForm.DirTreeView.SelectedNode)
         My.Forms.RestoreForm.FileListView.View = View.Details
         My.Forms.RestoreForm.VersionListView.Clear()
         ' A failed load keeps the error status that PopulateServerFiles set.

@@ -101,12 +101,12 @@ Partial Module BackupHelpers
         My.Forms.RestoreForm.Cursor = Cursors.WaitCursor
         My.Forms.RestoreForm.RestoreFormProgressBar.Visible = False
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIAByAGUAcwB0AGEAdQByAGEAdABpAG8AbgAuAC4ALgA="))
-        Dim rootName As String = ""
-        Dim serverDirectory As String = ""
-        ' TryBuildNodePath fills Id, rootName and serverDirectory from the selected node. The
+        Dim dirPath As String = ""
+        Dim dirName As String = ""
+        ' TryBuildNodePath fills Id, dirPath and dirName from the selected node. The
         ' restore runs only when it succeeds.
-        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
-            If RestoreOperations.RestoreBackup(computerName, Id, rootName, serverDirectory) Then
+        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, dirPath, dirName) Then
+            If RestoreOperations.RestoreBackup(computerName, Id, dirPath, dirName) Then
                 SetStatusText(StringDecoder.DecodeBase64Unicode("UgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIAByAOkAdQBzAHMAaQBlAA=="))
             Else
                 SetStatusText(StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4A"))
@@ -126,15 +126,15 @@ Partial Module BackupHelpers
         My.Forms.RestoreForm.Cursor = Cursors.WaitCursor
         My.Forms.RestoreForm.RestoreFormProgressBar.Visible = False
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIABzAHUAcABwAHIAZQBzAHMAaQBvAG4ALgAuAC4A"))
-        Dim rootName As String = ""
-        Dim serverDirectory As String = ""
-        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, rootName, serverDirectory) Then
+        Dim dirPath As String = ""
+        Dim dirName As String = ""
+        If TryBuildNodePath(My.Forms.RestoreForm.DirTreeView.SelectedNode, Id, dirPath, dirName) Then
             Dim Username As String = UserInfos.GetLocalUsername()
             Dim Password As String = UserInfos.GetLocalPassword()
             Dim ComputerPassword As String = UserInfos.GetComputerNamePassphrase(computerName)
-            ' The server receives the directory path only as hex text, encrypted with this
+            ' The server receives the directory name only as hex text, encrypted with this
             ' computer's passphrase.
-            Dim DirBin As Byte() = Utilities.string2byte(serverDirectory)
+            Dim DirBin As Byte() = Utilities.string2byte(dirName)
             Dim DirBinCrypted As Byte() = SymetricEncryption.encryptRijndaelWithPassPhrase(ComputerPassword, DirBin)
             Dim DirCrypted As String = Utilities.byte2hex(DirBinCrypted)
             Dim ret As WebServices.ServerDeleteDirReturnCode

@@ -16,14 +16,14 @@ Partial Module BackupHelpers
         RestoreForm.Cursor = Cursors.WaitCursor
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIABwAHUAcgBnAGUALgAuAC4A"))
 
-        Dim backupDirectory As String = ""
-        Dim nodeComputerName As String = ""
+        Dim dirPath As String = ""
+        Dim dirName As String = ""
         Dim filename As String = ""
         Dim fileStatus As String = ""
-        Dim storageDirectory As Int64, backupId As Int64
+        Dim dirId As Int64, fileId As Int64
         Dim rc As Boolean
 
-        If TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, nodeComputerName) = False Then
+        If TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, dirId, dirPath, dirName) = False Then
             RestoreForm.Cursor = Cursors.Arrow
             Exit Sub
         End If
@@ -37,7 +37,7 @@ Partial Module BackupHelpers
         Dim maxNumberOfVersions As Integer = CInt(Math.Round(result))
 
         For Each item As ListViewItem In RestoreForm.FileListView.SelectedItems
-            rc = ReadFileItemFields(item, backupId, filename, fileStatus)
+            rc = ReadFileItemFields(item, fileId, filename, fileStatus)
 
             If rc = False Then
                 ' One unreadable item ends the loop; items before it have already been purged on
@@ -58,7 +58,7 @@ Partial Module BackupHelpers
                 Dim encryptedFilename As Byte() = SymetricEncryption.encryptRijndaelWithPassPhrase(passphrase, byteFilename)
                 Dim encryptedFilenameHex As String = Utilities.byte2hex(encryptedFilename)
 
-                rc = WebServices.ServerPurgeFile(userId, userPassword, backupId, encryptedFilenameHex, maxNumberOfVersions)
+                rc = WebServices.ServerPurgeFile(userId, userPassword, fileId, encryptedFilenameHex, maxNumberOfVersions)
 
                 If rc = False Then
                     ' A failed purge only sets the status line, and the loop goes on with the next
@@ -83,15 +83,15 @@ Partial Module BackupHelpers
         RestoreForm.Cursor = Cursors.WaitCursor
         SetStatusText(StringDecoder.DecodeBase64Unicode("TABhAG4AYwBlAG0AZQBuAHQAIABkAGUAIABsAGEAIAByAGUAcwB0AGEAdQByAGEAdABpAG8AbgAuAC4ALgA="))
 
-        Dim backupId As Long
-        Dim storageDirectory As Long
-        Dim backupDirectory As String = ""
-        Dim computerName As String = ""
+        Dim fileId As Long
+        Dim dirId As Long
+        Dim dirPath As String = ""
+        Dim dirName As String = ""
         Dim filename As String = ""
         Dim fileStatus As String = ""
 
-        ' Here the source computer comes from the selected tree node, not from a parameter.
-        Dim rc As Boolean = TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, storageDirectory, backupDirectory, computerName)
+        ' The folder comes from the selected tree node.
+        Dim rc As Boolean = TryBuildNodePath(RestoreForm.DirTreeView.SelectedNode, dirId, dirPath, dirName)
 
         If rc = False Then
             RestoreForm.Cursor = Cursors.Arrow
@@ -100,16 +100,15 @@ Partial Module BackupHelpers
 
         For Each item As ListViewItem In RestoreForm.FileListView.SelectedItems
 
-            rc = ReadFileItemFields(item, backupId, filename, fileStatus)
+            rc = ReadFileItemFields(item, fileId, filename, fileStatus)
 
             If rc = False Then
                 RestoreForm.Cursor = Cursors.Arrow
                 Exit Sub
             End If
 
-            ' The restore goes from the node's computer to whichever computer is chosen in the
-            ' combo box.
-            rc = RestoreOperations.StartRestore(storageDirectory, backupDirectory, computerName, backupId, filename, RestoreForm.ComputerNameComboBox.SelectedItem.ToString())
+            ' The file is taken from the computer chosen in the combo box.
+            rc = RestoreOperations.StartRestore(dirId, dirPath, dirName, fileId, filename, RestoreForm.ComputerNameComboBox.SelectedItem.ToString())
 
             If rc = True Then
                 ' Each item overwrites the status line, so only the last item's outcome stays

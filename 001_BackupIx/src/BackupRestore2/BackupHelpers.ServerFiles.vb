@@ -10,25 +10,25 @@ Namespace BackupRestore2
         ''' Lists the server files of the tree node's folder into aListView. Returns False, with an
         ''' error status, if any step throws.
         ''' </summary>
-        Public Function PopulateServerFiles(ByVal estDossier As String, ByVal aListView As System.Windows.Forms.ListView, ByVal node As System.Windows.Forms.TreeNode) As Boolean
+        Public Function PopulateServerFiles(ByVal computerName As String, ByVal aListView As System.Windows.Forms.ListView, ByVal node As System.Windows.Forms.TreeNode) As Boolean
             Try
                 SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAZABlAHAAdQBpAHMAIABsAGUAIABzAGUAcgB2AGUAdQByAC4ALgAuAA=="))
 
                 Dim filescoll As LibraryIx.webservice.ServerListFiles.File()
                 ' The server call goes first, so a failed call leaves the current list on screen.
-                filescoll = WebServices.ServerListFiles(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), estDossier, node.Name)
+                filescoll = WebServices.ServerListFiles(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), computerName, node.Name)
 
                 'Vider la liste:
                 aListView.Items.Clear()
 
                 For Each fichier In filescoll
-                    ' The passphrase depends only on estDossier, so every name in this folder is
+                    ' The passphrase depends only on computerName, so every name in this folder is
                     ' decrypted with the same key.
-                    Dim fichierString As String = UserInfos.GetComputerNamePassphrase(estDossier)
+                    Dim passphrase As String = UserInfos.GetComputerNamePassphrase(computerName)
                     ' The server sends each file name as hex text of encrypted bytes. It is turned
                     ' back into bytes before decryption.
                     Dim fichierArray As Byte() = Utilities.hex2byte(fichier.fileName)
-                    Dim fichierClear As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(fichierString, fichierArray)
+                    Dim fichierClear As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(passphrase, fichierArray)
                     Dim text As String = Utilities.byte2string(fichierClear)
 
                     Dim item As ListViewItem
@@ -80,11 +80,11 @@ Namespace BackupRestore2
         ''' Returns False if the item has fewer than 8 sub-items or index 7 is not a valid Int64.
         ''' The ByRef outputs set before the failure keep their values.
         ''' </summary>
-        Private Function ReadFileItemFields(ByVal item As ListViewItem, ByRef fileId As Int64, ByRef fileName As String, ByRef versionNumber As String) As Boolean
+        Private Function ReadFileItemFields(ByVal item As ListViewItem, ByRef fileId As Int64, ByRef fileName As String, ByRef fileStatus As String) As Boolean
             Try
                 fileId = item.SubItems(7).Text
                 fileName = item.SubItems(0).Text
-                versionNumber = item.SubItems(1).Text
+                fileStatus = item.SubItems(1).Text
                 Return True
             Catch ex As Exception
                 Return False
@@ -96,7 +96,7 @@ Namespace BackupRestore2
         ''' </summary>
         ''' <remarks>Fonction ayant pour but d'exécuter la restauration
         ''' d'un fichier "déjà sauvegardé" (référencé sur nos serveurs).</remarks>
-        Public Sub RestoreSelectedFile(ByVal estDossier As String)
+        Public Sub RestoreSelectedFile(ByVal computerName As String)
             ' Exactly one version must be selected. The file and folder are read from the current
             ' selections in the other two controls.
             If My.Forms.RestoreForm.VersionListView.SelectedItems.Count <> 1 Then
@@ -117,14 +117,14 @@ Namespace BackupRestore2
 
                 Dim fileId As Int64
                 Dim fileName As String = ""
-                Dim fileVersion As String = ""
-                If My.Forms.RestoreForm.FileListView.SelectedItems.Count = 0 OrElse Not ReadFileItemFields(My.Forms.RestoreForm.FileListView.SelectedItems(0), fileId, fileName, fileVersion) Then Return
+                Dim fileStatus As String = ""
+                If My.Forms.RestoreForm.FileListView.SelectedItems.Count = 0 OrElse Not ReadFileItemFields(My.Forms.RestoreForm.FileListView.SelectedItems(0), fileId, fileName, fileStatus) Then Return
 
                 Dim versionId As Int64 = 0
-                Dim versionDetail As String = ""
-                Dim versionText As String = ""
-                Dim versionNumber As Integer
-                If Not ReadItemFields(My.Forms.RestoreForm.VersionListView.SelectedItems(0), versionId, versionDetail, versionText, versionNumber) Then Return
+                Dim compression As String = ""
+                Dim fileHashCode As String = ""
+                Dim numberOfBlocks As Integer
+                If Not ReadItemFields(My.Forms.RestoreForm.VersionListView.SelectedItems(0), versionId, compression, fileHashCode, numberOfBlocks) Then Return
 
                 ' If no restore target is chosen, the method stops before any restore call.
                 If Not RestoreOperations.ChooseRestoreTarget(folderPath, fileName) Then
@@ -134,7 +134,7 @@ Namespace BackupRestore2
 
                 My.Forms.RestoreForm.Cursor = Cursors.WaitCursor 'Curseur Sablier
 
-                Dim response As Boolean = RestoreOperations.RestoreFileVersion(estDossier, fileName, folderPath, versionId, versionText, versionNumber, versionDetail)
+                Dim response As Boolean = RestoreOperations.RestoreFileVersion(computerName, fileName, folderPath, versionId, fileHashCode, numberOfBlocks, compression)
                 If response Then
                     SetStatusText(StringDecoder.DecodeBase64Unicode("UgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIAByAOkAdQBzAHMAaQBlAA=="))
                 Else
@@ -146,7 +146,7 @@ Namespace BackupRestore2
 
         End Sub
 
-        Public Sub LoadVersionList(ByVal estDossier As String)
+        Public Sub LoadVersionList(ByVal computerName As String)
 
             ' Does nothing unless exactly one file is selected.
             If My.Forms.RestoreForm.FileListView.SelectedItems.Count <> 1 Then Return
@@ -154,7 +154,7 @@ Namespace BackupRestore2
             SetStatusText(StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAdgBlAHIAcwBpAG8AbgBzAC4ALgAuAA=="))
             ' CLng throws if sub-item 7 is not numeric. Nothing in this method catches it.
             Dim fileId As Int64 = CLng(My.Forms.RestoreForm.FileListView.SelectedItems(0).SubItems(7).Text)
-            PopulateServerList(estDossier, fileId, My.Forms.RestoreForm.VersionListView)
+            PopulateServerList(computerName, fileId, My.Forms.RestoreForm.VersionListView)
 
             ' Afficher tous les éléments:
             '   Grille

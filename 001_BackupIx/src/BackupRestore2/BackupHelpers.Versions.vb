@@ -20,17 +20,18 @@ Partial Friend Module BackupHelpers
     End Sub
 
     ''' <summary>
-    ''' Remplir l'affichage des fichiers d'un répertoire
+    ''' Remplir l'affichage des versions d'un fichier
     ''' </summary>
-    ''' <param name="path">Chemin relatif du répertoire</param>
+    ''' <param name="computerName">Ordinateur sauvegardé</param>
+    ''' <param name="fileId">Identifiant du fichier sur le serveur</param>
     ''' <param name="lv">Référence le listView à remplir</param>
-    Public Function PopulateServerList(path As String, backupId As Long, lv As ListView) As Boolean
+    Public Function PopulateServerList(computerName As String, fileId As Long, lv As ListView) As Boolean
 
         Try
             SetupColumns(lv)
 
             'récupérer la liste depuis le service distant
-            Dim versions() As LibraryIx.webservice.ServerListVersions.Version = WebServices.ServerListVersions(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), path, backupId)
+            Dim versions() As LibraryIx.webservice.ServerListVersions.Version = WebServices.ServerListVersions(UserInfos.GetLocalUsername(), UserInfos.GetLocalPassword(), computerName, fileId)
 
             lv.Items.Clear()
             For Each version As LibraryIx.webservice.ServerListVersions.Version In versions

@@ -33,7 +33,7 @@ Partial Module BackupHelpers
         RestoreForm.Cursor = System.Windows.Forms.Cursors.Arrow
     End Sub
 
-    Public Sub ShowDirectory(ByVal name As String)
+    Public Sub ShowDirectory(ByVal computerName As String)
         RestoreForm.Cursor = System.Windows.Forms.Cursors.WaitCursor
         SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAcgDpAHAAZQByAHQAbwBpAHIAZQBzAC4ALgAuAA=="))
         RestoreForm.DirTreeView.Nodes.Clear()
@@ -54,7 +54,7 @@ Partial Module BackupHelpers
         RestoreForm.DirTreeView.ShowPlusMinus = True
 
         ConfigureListColumns(RestoreForm.FileListView)
-        LoadServerTree(RestoreForm.DirTreeView, name)
+        LoadServerTree(RestoreForm.DirTreeView, computerName)
         SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
         RestoreForm.Cursor = System.Windows.Forms.Cursors.Arrow
     End Sub

@@ -2,18 +2,18 @@ Namespace DeletedFilesBackup
 Module TrashFormHelper
 
     '---------------------------------------------------------------------------
-    Public Sub SetStatusText(ByVal s As String)
-        My.Forms.TrashForm.TrashFormToolStripStatusLabel.Text = s
+    Public Sub SetStatusText(ByVal text As String)
+        My.Forms.TrashForm.TrashFormToolStripStatusLabel.Text = text
         My.Forms.TrashForm.Refresh()
     End Sub
 
     '---------------------------------------------------------------------------
-    Public Sub InitProgressBar(ByVal i As Integer)
-        ' Minimum is set to zero first, so the bar always counts up from zero. A negative i makes
+    Public Sub InitProgressBar(ByVal max As Integer)
+        ' Minimum is set to zero first, so the bar always counts up from zero. A negative max makes
         ' the Maximum setter throw.
         My.Forms.TrashForm.TrashFormProgressBar.Minimum = 0
-        My.Forms.TrashForm.TrashFormProgressBar.Maximum = i
-        ' With Step at 1, each PerformStep call advances the bar by exactly one unit, so i should
+        My.Forms.TrashForm.TrashFormProgressBar.Maximum = max
+        ' With Step at 1, each PerformStep call advances the bar by exactly one unit, so max should
         ' be the number of items to process.
         My.Forms.TrashForm.TrashFormProgressBar.Step = 1
         My.Forms.TrashForm.TrashFormProgressBar.Value = 0
@@ -21,12 +21,12 @@ Module TrashFormHelper
     End Sub
 
     '---------------------------------------------------------------------------
-    Public Sub LoadDeletedFiles(ByVal s As String)
+    Public Sub LoadDeletedFiles(ByVal computerName As String)
         SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzAC4ALgAuAA=="))
         ' Loading the list reports no progress, so the bar stays hidden.
         My.Forms.TrashForm.TrashFormProgressBar.Visible = False
         SetupListViewColumns(My.Forms.TrashForm.DeletedFileListView)
-        If LoadServerDeletedFiles(s, My.Forms.TrashForm.DeletedFileListView) Then
+        If LoadServerDeletedFiles(computerName, My.Forms.TrashForm.DeletedFileListView) Then
             SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAHQAZQByAG0AaQBuAOkA"))
         Else
             SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAYwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAcwB1AHAAcAByAGkAbQDpAHMAIABkAGUAcAB1AGkAcwAgAGwAZQAgAHMAZQByAHYAZQB1AHIALgA="))
@@ -48,7 +48,7 @@ Module TrashFormHelper
     End Sub
 
     '---------------------------------------------------------------------------
-    Private Function LoadServerDeletedFiles(ByVal s As String, ByVal lv As ListView) As Boolean
+    Private Function LoadServerDeletedFiles(ByVal computerName As String, ByVal lv As ListView) As Boolean
         Try
             Dim data As LibraryIx.webservice.ServerListDeletedFiles.DeletedFile()
             Dim di As LibraryIx.webservice.ServerListDeletedFiles.DeletedFile
@@ -58,7 +58,7 @@ Module TrashFormHelper
             Dim bte() As Byte
             BackupRestore2.BackupHelpers.SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBoAGEAcgBnAGUAbQBlAG4AdAAgAGQAZQAgAGwAYQAgAGwAaQBzAHQAZQAgAGQAZQBzACAAZgBpAGMAaABpAGUAcgBzACAAZABlAHAAdQBpAHMAIABsAGUAIABzAGUAcgB2AGUAdQByAC4A"))
             ' The server is queried for the computer named in the RestoreForm combo box, while
-            ' names are decrypted with the passphrase for s.
+            ' names are decrypted with the passphrase for computerName.
             data = LibraryIx.WebServices.ServerListDeletedFiles(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword, My.Forms.RestoreForm.ComputerNameComboBox.Text)
             ' The list is cleared only after the server call returns, so a failed call leaves the
             ' previous rows in place.
@@ -66,11 +66,11 @@ Module TrashFormHelper
             For Each di In data
                 ' The variable first holds the passphrase key and is then overwritten by the
                 ' decrypted directory name; fileName below is reused the same way.
-                directoryPwd = LibraryIx.UserInfos.GetComputerNamePassphrase(s)
+                directoryPwd = LibraryIx.UserInfos.GetComputerNamePassphrase(computerName)
                 bte = LibraryIx.Utilities.hex2byte(di.dirName)
                 bte = LibraryIx.SymetricEncryption.decryptRijndaelWithPassPhrase(directoryPwd, bte)
                 directoryPwd = LibraryIx.Utilities.byte2string(bte)
-                fileName = LibraryIx.UserInfos.GetComputerNamePassphrase(s)
+                fileName = LibraryIx.UserInfos.GetComputerNamePassphrase(computerName)
                 bte = LibraryIx.Utilities.hex2byte(di.fileName)
                 bte = LibraryIx.SymetricEncryption.decryptRijndaelWithPassPhrase(fileName, bte)
                 fileName = LibraryIx.Utilities.byte2string(bte)
@@ -146,7 +146,7 @@ Module TrashFormHelper
 
     '---------------------------------------------------------------------------
     ' restaure le fichier sélectionné de la corbeille, puis recharge la liste
-    Public Sub UndeleteSelectedFile(ByVal s As String)
+    Public Sub UndeleteSelectedFile(ByVal computerName As String)
         Dim fileId As Long
         Dim pathname As String = ""
         If My.Forms.TrashForm.DeletedFileListView.SelectedItems.Count = 0 OrElse Not GetListViewItemInfo(My.Forms.TrashForm.DeletedFileListView.SelectedItems(0), fileId, pathname) Then
@@ -154,9 +154,9 @@ Module TrashFormHelper
             Exit Sub
         End If
         ' As elsewhere, the server receives the file name encrypted with the passphrase and hex-encoded.
-        Dim bte() As Byte = LibraryIx.SymetricEncryption.encryptRijndaelWithPassPhrase(LibraryIx.UserInfos.GetComputerNamePassphrase(s), LibraryIx.Utilities.string2byte(pathname))
-        Dim rc As Integer = LibraryIx.WebServices.ServerUndeleteFile(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword, s, fileId, LibraryIx.Utilities.byte2hex(bte))
-        LoadDeletedFiles(s)
+        Dim bte() As Byte = LibraryIx.SymetricEncryption.encryptRijndaelWithPassPhrase(LibraryIx.UserInfos.GetComputerNamePassphrase(computerName), LibraryIx.Utilities.string2byte(pathname))
+        Dim rc As Integer = LibraryIx.WebServices.ServerUndeleteFile(LibraryIx.UserInfos.GetLocalUsername, LibraryIx.UserInfos.GetLocalPassword, computerName, fileId, LibraryIx.Utilities.byte2hex(bte))
+        LoadDeletedFiles(computerName)
         If rc <> 0 Then SetStatusText(StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZABlACAAbABhACAAcgBlAHMAdABhAHUAcgBhAHQAaQBvAG4AIABkAHUAIABmAGkAYwBoAGkAZQByAA=="))
     End Sub
 
