@@ -67,7 +67,7 @@ Public Class RestoreTests
         Dim first As ListViewItem = f.VersionListView.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "1")
         Dim target As String = Path.Combine(Path.GetDirectoryName(file), "out")
         Directory.CreateDirectory(target)
-        ' What RestoreSelectedFile does once the save dialog has given the folder.
+        ' What RestoreSelectedVersion does once the save dialog has given the folder.
         Assert.True(RestoreOperations.RestoreFileVersion(Pc, "f.txt", target, CLng(first.SubItems(5).Text), first.SubItems(6).Text, CInt(first.SubItems(7).Text), first.SubItems(4).Text))
         Assert.Equal(New Byte() {1, 2, 3}, IO.File.ReadAllBytes(Path.Combine(target, "f.txt")))
         ' Restoring files (not a version) takes the newest one.
@@ -75,7 +75,7 @@ Public Class RestoreTests
         ' A version still chosen once no file is: nothing to restore
         first.Selected = True
         f.FileListView.SelectedItems.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Selected = False)
-        RestoreSelectedFile(Pc)
+        RestoreSelectedVersion(Pc)
     End Sub
 
     <Fact>

@@ -99,8 +99,8 @@ Public Class RestoreEngine
 
                     Dim data As Byte() = System.Convert.FromBase64String(block.data)
 
-                    Dim crypted As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(key, data)
-                    If crypted Is Nothing Then
+                    Dim decrypted As Byte() = SymetricEncryption.decryptRijndaelWithPassPhrase(key, data)
+                    If decrypted Is Nothing Then
                         Dim msg As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQBSAFIATwBSAA==")
                         Dim msg2 As String = StringHelpers.StringDecoder.DecodeBase64Unicode("RQByAHIAZQB1AHIAIABsAG8AcgBzACAAZAB1ACAAZADpAGMAcgB5AHAAdABhAGcAZQAgADoAIAA=") & Me.fileDir & StringHelpers.StringDecoder.DecodeBase64Unicode("XAA=") & Me.fileName & StringHelpers.StringDecoder.DecodeBase64Unicode("IAAtACAAYgBsAG8AYwAgADoAIAA=") & i
                         Utilities.Log(msg, msg2)
@@ -108,7 +108,7 @@ Public Class RestoreEngine
                         Return False
                     End If
 
-                    bw.Write(crypted)
+                    bw.Write(decrypted)
                 Else
                     bw.Write(System.Convert.FromBase64String(block.data))
                 End If

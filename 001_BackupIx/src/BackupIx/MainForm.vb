@@ -201,9 +201,9 @@ Partial Public Class MainForm
 
     Private Sub GetPassphraseButton_Click(ByVal sender As System.Object, _
                                           ByVal e As System.EventArgs) Handles GetPassphraseButton.Click
-        ' The change form opens only after PromptAndVerifyPassphrase returns True. A failure shows
+        ' The change form opens only after PromptAndVerifyPassword returns True. A failure shows
         ' a warning and opens nothing.
-        If Not SettingsBinder.PromptAndVerifyPassphrase() Then
+        If Not SettingsBinder.PromptAndVerifyPassword() Then
             MsgBox("Mot de passe incorrect.", MsgBoxStyle.Exclamation)
             Exit Sub
         Else

@@ -315,9 +315,9 @@ Partial Public Class NotificationManager
   ''' Ajouter une notification informative
   ''' </summary>
   Private Sub AddNotificationInfo(ByVal code As String, ByVal message As String, ByVal criticality As NotificationCriticality)
-    Dim founfNotification As New Notification()
-    founfNotification = Nothing
-    Dim notifExists As Boolean = Me.IsNotificationFound(code, founfNotification)
+    Dim foundNotification As New Notification()
+    foundNotification = Nothing
+    Dim notifExists As Boolean = Me.IsNotificationFound(code, foundNotification)
 
     ' Si notif pas existante, on en ajoute une nouvelle
     If Not (notifExists) Then
@@ -340,10 +340,10 @@ Partial Public Class NotificationManager
       updatedNotification.isActive = True
       ' Keeps the previous timestamp, so refreshing the text and level on every check does not
       ' reset the repeat delay.
-      updatedNotification.lastDateTimeNotified = founfNotification.lastDateTimeNotified
+      updatedNotification.lastDateTimeNotified = foundNotification.lastDateTimeNotified
       updatedNotification.message = message
       Me.notifications.Add(updatedNotification)
-      Me.notifications.Remove(founfNotification)
+      Me.notifications.Remove(foundNotification)
     End If
   End Sub
 

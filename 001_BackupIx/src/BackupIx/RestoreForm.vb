@@ -62,7 +62,7 @@ Public Class RestoreForm
     End Sub
 
     Private Sub RestoreFileMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RestoreFileMenuItem.Click
-        RestoreSelectedComputer()
+        RestoreSelectedFiles()
     End Sub
 
     Private Sub PurgeFileMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PurgeFileMenuItem.Click
@@ -83,11 +83,11 @@ Public Class RestoreForm
     End Sub
 
     Private Sub RestoreVersionMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RestoreVersionMenuItem.Click
-        RestoreSelectedFile(ComputerNameComboBox.Text)
+        RestoreSelectedVersion(ComputerNameComboBox.Text)
     End Sub
 
     Private Sub RestoreDirMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RestoreDirMenuItem.Click
-        EndRestoreOperation(ComputerNameComboBox.Text)
+        RestoreSelectedDirectory(ComputerNameComboBox.Text)
     End Sub
 
     Private Sub DeleteDirMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteDirMenuItem.Click

@@ -89,7 +89,7 @@ Partial Module BackupHelpers
     End Function
 
 
-    Public Sub EndRestoreOperation(ByVal computerName As String)
+    Public Sub RestoreSelectedDirectory(ByVal computerName As String)
         Dim Id As Long
         Dim r = My.Forms.RestoreForm.DirTreeView.SelectedNode
         ' Without a selected node, the sub warns and exits before the cursor or status bar

@@ -73,7 +73,7 @@ Partial Module BackupHelpers
         RestoreForm.Cursor = Cursors.Arrow
     End Sub
 
-    Public Sub RestoreSelectedComputer()
+    Public Sub RestoreSelectedFiles()
 
         If RestoreForm.FileListView.SelectedItems.Count = 0 Then
             MsgBox(StringDecoder.DecodeBase64Unicode("VgBvAHUAcwAgAGQAZQB2AGUAegAgAHMA6QBsAGUAYwB0AGkAbwBuAG4AZQByACAAdQBuACAAZgBpAGMAaABpAGUAcgA="), MsgBoxStyle.Exclamation)

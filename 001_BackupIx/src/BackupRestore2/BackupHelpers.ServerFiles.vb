@@ -96,7 +96,7 @@ Namespace BackupRestore2
         ''' </summary>
         ''' <remarks>Fonction ayant pour but d'exécuter la restauration
         ''' d'un fichier "déjà sauvegardé" (référencé sur nos serveurs).</remarks>
-        Public Sub RestoreSelectedFile(ByVal computerName As String)
+        Public Sub RestoreSelectedVersion(ByVal computerName As String)
             ' Exactly one version must be selected. The file and folder are read from the current
             ' selections in the other two controls.
             If My.Forms.RestoreForm.VersionListView.SelectedItems.Count <> 1 Then

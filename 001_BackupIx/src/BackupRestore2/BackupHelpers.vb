@@ -44,10 +44,10 @@ Partial Module BackupHelpers
 
         Dim images As New System.Windows.Forms.ImageList
         ' Images are stored under these keys, so key lookups must use the same text.
-        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("YwBvAG0AcAB1AHQAZQByAA=="), ProjectResources.ResourceAccessor.BitmapResourceB)
-        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("ZAByAGkAdgBlAA=="), ProjectResources.ResourceAccessor.BitmapResourceC)
-        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("YwBsAG8AcwBlAGQARgBvAGwAZABlAHIA"), ProjectResources.ResourceAccessor.BitmapResourceA)
-        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("bwBwAGUAbgBGAG8AbABkAGUAcgA="), ProjectResources.ResourceAccessor.BitmapResourceD)
+        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("YwBvAG0AcAB1AHQAZQByAA=="), ProjectResources.ResourceAccessor.ComputerBitmap)
+        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("ZAByAGkAdgBlAA=="), ProjectResources.ResourceAccessor.DriveBitmap)
+        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("YwBsAG8AcwBlAGQARgBvAGwAZABlAHIA"), ProjectResources.ResourceAccessor.ClosedFolderBitmap)
+        images.Images.Add(StringHelpers.StringDecoder.DecodeBase64Unicode("bwBwAGUAbgBGAG8AbABkAGUAcgA="), ProjectResources.ResourceAccessor.OpenFolderBitmap)
         RestoreForm.DirTreeView.ImageList = images
         RestoreForm.RestoreFormProgressBar.Visible = False
         RestoreForm.DirTreeView.ShowLines = True

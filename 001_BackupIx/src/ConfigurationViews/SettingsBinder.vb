@@ -109,7 +109,7 @@ Friend Module SettingsBinder
 
     Public Sub RunServerSpeedTest()
         ' This stays 0 unless TestUploadSpeed assigns it.
-        Dim uppderloadSpeed As Double
+        Dim uploadSpeed As Double
         SetStatusText(StringDecoder.DecodeBase64Unicode("VABlAHMAdAAgAGQAZQAgAGwAYQAgAGMAbwBuAG4AZQB4AGkAbwBuAC4ALgAuAA=="))
         Dim errorMessage As String = ""
         ' If the connection test fails, the upload test never runs and nothing is stored.
@@ -120,7 +120,7 @@ Friend Module SettingsBinder
         End If
 
         SetStatusText(StringDecoder.DecodeBase64Unicode("VABlAHMAdAAgAGQAZQAgAGwAYQAgAHYAaQB0AGUAcwBzAGUAIABkAGUAIABjAG8AbgBuAGUAeABpAG8AbgAuAC4ALgA="))
-        Dim speedTestPassed As Boolean = LibraryIx.ServerInfos.TestUploadSpeed(uppderloadSpeed)
+        Dim speedTestPassed As Boolean = LibraryIx.ServerInfos.TestUploadSpeed(uploadSpeed)
 
         My.Forms.MainForm.Cursor = Cursors.Arrow
         If Not speedTestPassed Then
@@ -129,12 +129,12 @@ Friend Module SettingsBinder
             Dim msg As String
             ' The measured value is scaled before display, for example 2048 gives Int(2048 * 10 /
             ' 1024) = 20. Int drops the fraction rather than rounding.
-            msg = StringDecoder.DecodeBase64Unicode("TABhACAAYwBvAG4AbgBlAGMAdABpAG8AbgAgAGEAdgBlAGMAIABsAGUAIABzAGUAcgB2AGUAdQByACAAZgBvAG4AYwB0AGkAbwBuAG4AZQAuACAAVgBpAHQAZQBzAHMAZQAgAGQAZQAgAHQAcgBhAG4AcwBmAGUAcgB0ACAA") & Int(uppderloadSpeed * 10 / 1024) & StringDecoder.DecodeBase64Unicode("IABrAGIALwBzAA==")
+            msg = StringDecoder.DecodeBase64Unicode("TABhACAAYwBvAG4AbgBlAGMAdABpAG8AbgAgAGEAdgBlAGMAIABsAGUAIABzAGUAcgB2AGUAdQByACAAZgBvAG4AYwB0AGkAbwBuAG4AZQAuACAAVgBpAHQAZQBzAHMAZQAgAGQAZQAgAHQAcgBhAG4AcwBmAGUAcgB0ACAA") & Int(uploadSpeed * 10 / 1024) & StringDecoder.DecodeBase64Unicode("IABrAGIALwBzAA==")
 
             MsgBox(msg, MsgBoxStyle.DefaultButton1)
             ' The raw measured value is stored, not the scaled figure shown in the box. It is
             ' stored only when the test passed.
-            LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("VQBwAGwAbwBhAGQAUwBwAGUAZQBkAA=="), uppderloadSpeed)
+            LibraryIx.SettingManager.SetApplicationSetting(StringDecoder.DecodeBase64Unicode("VQBwAGwAbwBhAGQAUwBwAGUAZQBkAA=="), uploadSpeed)
         End If
 
         SetStatusText("")
@@ -546,14 +546,14 @@ Friend Module SettingsBinder
     ''' <summary>
     ''' Any exception counts as a failed check, so callers only ever get True or False.
     ''' </summary>
-    Public Function PromptAndVerifyPassphrase() As Boolean
+    Public Function PromptAndVerifyPassword() As Boolean
         Try
-            Dim deleterepdialog As String = StringDecoder.DecodeBase64Unicode("VgBlAHUAaQBsAGwAZQB6ACAAcwBhAGkAcwBpAHIAIAB2AG8AdAByAGUAIABtAG8AdAAgAGQAZQAgAHAAYQBzAHMAZQAgAHAAbwB1AHIAIABjAG8AbgB0AGkAbgB1AGUAcgAgADoA")
-            Dim phr As String = ""
-            phr = InputBox(deleterepdialog, StringDecoder.DecodeBase64Unicode("TQBvAHQAIABkAGUAIABwAGEAcwBzAGUA"))
+            Dim prompt As String = StringDecoder.DecodeBase64Unicode("VgBlAHUAaQBsAGwAZQB6ACAAcwBhAGkAcwBpAHIAIAB2AG8AdAByAGUAIABtAG8AdAAgAGQAZQAgAHAAYQBzAHMAZQAgAHAAbwB1AHIAIABjAG8AbgB0AGkAbgB1AGUAcgAgADoA")
+            Dim password As String = ""
+            password = InputBox(prompt, StringDecoder.DecodeBase64Unicode("TQBvAHQAIABkAGUAIABwAGEAcwBzAGUA"))
             ' The typed text must exactly match the value from UserInfos.GetLocalPassword. Cancel
             ' in InputBox returns an empty string.
-            If (phr = LibraryIx.UserInfos.GetLocalPassword) Then
+            If (password = LibraryIx.UserInfos.GetLocalPassword) Then
                 Return True
             End If
             Return False

@@ -4,9 +4,9 @@ Namespace ProjectResources
 ''' 16x16 placeholder.
 ''' </summary>
 Friend Module ResourceAccessor
-    Friend ReadOnly BitmapResourceA As New Bitmap(16, 16)
-    Friend ReadOnly BitmapResourceB As New Bitmap(16, 16)
-    Friend ReadOnly BitmapResourceC As New Bitmap(16, 16)
-    Friend ReadOnly BitmapResourceD As New Bitmap(16, 16)
+    Friend ReadOnly ClosedFolderBitmap As New Bitmap(16, 16)
+    Friend ReadOnly ComputerBitmap As New Bitmap(16, 16)
+    Friend ReadOnly DriveBitmap As New Bitmap(16, 16)
+    Friend ReadOnly OpenFolderBitmap As New Bitmap(16, 16)
 End Module
 End Namespace
