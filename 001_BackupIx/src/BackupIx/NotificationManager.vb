@@ -136,12 +136,8 @@ Partial Public Class NotificationManager
       Dim existingNotifications() As String = currentNotifications.Split(splitter)
       For Each notificationLine As String In existingNotifications
         With notificationLine
-          Dim str As Int32 = notificationLine.Length()
-          Dim lengthText As String = str
-          Dim trimmedNotification As String = Trim(lengthText)
-          Dim longueur As Double = trimmedNotification
           ' Skips empty segments, such as the one after a trailing '#'.
-          If longueur > 0 Then
+          If notificationLine.Length > 0 Then
             ' Expects five fields in the order code, criticality, isActive, date, message. Fewer
             ' fields, or a field that does not convert, throws and makes the whole load return
             ' False.
@@ -289,13 +285,11 @@ Partial Public Class NotificationManager
   ''' <param name="code">code de la notification</param>
   ''' <returns>notification ou notification.isActive = false si erreur</returns>
   Private Function GetNotification(ByVal code As String) As Notification
-    Dim existingNotification As New Notification
-    ' Resets to the default value, with an empty code and zero fields.
-    existingNotification = Nothing
+    ' The default value, with an empty code and zero fields.
+    Dim existingNotification As Notification = Nothing
     If Me.IsNotificationFound(code, existingNotification) Then
 
-      Dim toGet As New Notification
-      toGet = Nothing
+      Dim toGet As Notification = Nothing
       toGet.code = existingNotification.code
       toGet.criticality = existingNotification.criticality
       ' Stamps the raising time, which restarts the 24-hour delay for this alert.
@@ -315,14 +309,12 @@ Partial Public Class NotificationManager
   ''' Ajouter une notification informative
   ''' </summary>
   Private Sub AddNotificationInfo(ByVal code As String, ByVal message As String, ByVal criticality As NotificationCriticality)
-    Dim foundNotification As New Notification()
-    foundNotification = Nothing
+    Dim foundNotification As Notification = Nothing
     Dim notifExists As Boolean = Me.IsNotificationFound(code, foundNotification)
 
     ' Si notif pas existante, on en ajoute une nouvelle
     If Not (notifExists) Then
-      Dim newNotification As New Notification()
-      newNotification = Nothing
+      Dim newNotification As Notification = Nothing
       newNotification.criticality = criticality
       newNotification.isActive = True
       ' A new entry gets this fixed date instead of now, so its first raising does not wait for
@@ -333,8 +325,7 @@ Partial Public Class NotificationManager
       Me.notifications.Add(newNotification)
     Else
       ' Si la notif existe deja, on la met à jour
-      Dim updatedNotification As New Notification()
-      updatedNotification = Nothing
+      Dim updatedNotification As Notification = Nothing
       updatedNotification.code = code
       updatedNotification.criticality = criticality
       updatedNotification.isActive = True
@@ -352,8 +343,7 @@ Partial Public Class NotificationManager
   ''' </summary>
   ''' <param name="code">code de la notification a desactiver</param>
   Private Sub DisableNotification(ByVal code As String)
-    Dim toDisable As New Notification
-    toDisable = Nothing
+    Dim toDisable As Notification = Nothing
     If Me.IsNotificationFound(code, toDisable) Then
       ' Disabling removes the entry completely. If the condition returns, the alert is treated as
       ' new with the fixed initial date.

@@ -128,7 +128,7 @@ Partial Friend Module BackupHelpers
                     End If
 
                 Else
-                    returnVal = String.Compare(CType(x, ListViewItem).SubItems(_columnIndex).Text, CType(y, ListViewItem).SubItems(_columnIndex).Text)
+                    returnVal = String.Compare(strX, strY)
                 End If
             End If
 

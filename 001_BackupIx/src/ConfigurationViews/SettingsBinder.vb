@@ -416,10 +416,8 @@ Friend Module SettingsBinder
         ' two rows, and an empty last piece that is skipped.
         entries = exclu.Split(CType("#", Char))
         For Each elem As String In entries
-            ' The length goes to text and back, so this is just elem.Length. Empty pieces, such as
-            ' a trailing '#', are dropped.
-            Dim elemLength As Double = CType(Trim(CStr(elem.Length)), Double)
-            If elemLength > 0 Then
+            ' Empty pieces, such as a trailing '#', are dropped.
+            If elem.Length > 0 Then
                 My.Forms.MainForm.ExclusionListDataGridView.Rows.Add(elem.Split(";"c))
             End If
         Next
@@ -549,8 +547,7 @@ Friend Module SettingsBinder
     Public Function PromptAndVerifyPassword() As Boolean
         Try
             Dim prompt As String = StringDecoder.DecodeBase64Unicode("VgBlAHUAaQBsAGwAZQB6ACAAcwBhAGkAcwBpAHIAIAB2AG8AdAByAGUAIABtAG8AdAAgAGQAZQAgAHAAYQBzAHMAZQAgAHAAbwB1AHIAIABjAG8AbgB0AGkAbgB1AGUAcgAgADoA")
-            Dim password As String = ""
-            password = InputBox(prompt, StringDecoder.DecodeBase64Unicode("TQBvAHQAIABkAGUAIABwAGEAcwBzAGUA"))
+            Dim password As String = InputBox(prompt, StringDecoder.DecodeBase64Unicode("TQBvAHQAIABkAGUAIABwAGEAcwBzAGUA"))
             ' The typed text must exactly match the value from UserInfos.GetLocalPassword. Cancel
             ' in InputBox returns an empty string.
             If (password = LibraryIx.UserInfos.GetLocalPassword) Then

@@ -8,8 +8,7 @@ Namespace InputValidation
         ''' maximum inclusive.
         ''' </summary>
         Public Function ValidateNumericInRange(value As String, fieldName As String, minimum As Double, maximum As Double) As Object
-            Dim text As String = value
-            If Not IsNumeric(text) Then
+            If Not IsNumeric(value) Then
                 MsgBox(fieldName & DecodeBase64Unicode("IABkAG8AaQB0ACAA6gB0AHIAZQAgAHUAbgAgAG4AbwBtAGIAcgBlAA=="), MsgBoxStyle.Exclamation)
                 Return False
             End If
