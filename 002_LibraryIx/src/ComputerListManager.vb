@@ -16,21 +16,21 @@ Public Class ComputerListManager
 #Region "Public Methods"
 
     Public Function GetComputerPassphrase(ByVal computerName As String) As String
-        Dim computerLines As String()
-        Dim computerList As String
         Dim fields As String()
+        Dim computerList As String
+        Dim computerLines As String()
         Dim line As String
         Try
             computerList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
             If computerList Is Nothing Then
                 Return ""
             End If
-            fields = computerList.Split(LINE_SEPARATOR.ToCharArray)
-            For Each line In fields
+            computerLines = computerList.Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In computerLines
                 If line.Length > 0 Then
-                    computerLines = line.Split(FIELD_SEPARATOR.ToCharArray)
-                    If computerLines(0) = computerName Then
-                        Return DirectoryListManager.UnescapeField(computerLines(1))
+                    fields = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    If fields(0) = computerName Then
+                        Return DirectoryListManager.UnescapeField(fields(1))
                     End If
                 End If
             Next
@@ -43,24 +43,24 @@ Public Class ComputerListManager
 
 
     Public Function SetComputerPassphrase(ByVal computerName As String, ByVal passphrase As String) As Boolean
-        Dim computerLines As String()
+        Dim fields As String()
         Dim computerList As String
         Dim computerFound As Boolean
         Dim storedList As String
-        Dim fields As String()
+        Dim computerLines As String()
         Dim line As String
         passphrase = DirectoryListManager.EscapeField(passphrase)
         storedList = Utilities.byte2string(SymetricEncryption.DecodeHexStringToByteArray(SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("QwBvAG0AcAB1AHQAZQByAEwAaQBzAHQA"))))
         computerFound = False
         computerList = ""
         If storedList IsNot Nothing Then
-            fields = storedList.Split(LINE_SEPARATOR.ToCharArray)
-            For Each line In fields
+            computerLines = storedList.Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In computerLines
                 If line.Length > 0 Then
-                    computerLines = line.Split(FIELD_SEPARATOR.ToCharArray)
-                    If computerLines(0) = computerName Then
+                    fields = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    If fields(0) = computerName Then
                         computerFound = True
-                        computerList = computerList & computerLines(0) & FIELD_SEPARATOR & passphrase & LINE_SEPARATOR
+                        computerList = computerList & fields(0) & FIELD_SEPARATOR & passphrase & LINE_SEPARATOR
                     Else
                         computerList = computerList & line & LINE_SEPARATOR
                     End If

@@ -23,22 +23,22 @@ Public Class DirectoryListManager
 
 
     Public Function GetDirectoryList() As Collection(Of DirectoryToBackup)
-        Dim directoryLines As String()
         Dim fields As String()
+        Dim directoryLines As String()
         Dim line As String
         Dim directory As DirectoryToBackup
         Dim directoryCollection As Collection(Of DirectoryToBackup)
         Try
             directoryCollection = New Collection(Of DirectoryToBackup)
-            fields = SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA=")).Split(LINE_SEPARATOR.ToCharArray)
-            For Each line In fields
+            directoryLines = SettingManager.GetApplicationSetting(StringHelpers.StringDecoder.DecodeBase64Unicode("RABpAHIAZQBjAHQAbwByAHkATABpAHMAdAA=")).Split(LINE_SEPARATOR.ToCharArray)
+            For Each line In directoryLines
                 If line.Length > 0 Then
-                    directoryLines = line.Split(FIELD_SEPARATOR.ToCharArray)
+                    fields = line.Split(FIELD_SEPARATOR.ToCharArray)
                     directory = New DirectoryToBackup
-                    directory.directoryName = UnescapeField(directoryLines(0))
-                    directory.includeSubDirectories = CBool(directoryLines(1))
-                    directory.versions = CInt(directoryLines(2))
-                    directory.encryption = CBool(directoryLines(3))
+                    directory.directoryName = UnescapeField(fields(0))
+                    directory.includeSubDirectories = CBool(fields(1))
+                    directory.versions = CInt(fields(2))
+                    directory.encryption = CBool(fields(3))
                     directoryCollection.Add(directory)
                 End If
             Next

@@ -162,7 +162,7 @@ End Class
 
 Public Class UserInfos
     'Longueur de la clef pour acceder à la clef de cryptage
-    Public Shared passPhraseLength As Integer = 32
+    Public Shared passPhraseLength As Integer = SymetricEncryption.PassphraseLength
 
 #Region "Gestion du nom d'utilisateur local"
     'Accede au nom d'utilisateur local
