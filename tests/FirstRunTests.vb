@@ -1,6 +1,6 @@
 Imports LibraryIx
 
-' The first-run configuration (issue 6): welcome, connection, account, passphrase, through the
+' The first-run configuration: welcome, connection, account, passphrase, through the
 ' forms' own handlers against the server stand-in (TestSupport's account has this computer).
 Public Class FirstRunTests
 

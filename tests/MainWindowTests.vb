@@ -3,7 +3,7 @@ Imports App.Scheduling
 Imports InputValidation
 Imports LibraryIx
 
-' The main window's jobs (issue 5) through SettingsBinder and the forms as MainForm joins them,
+' The main window's jobs through SettingsBinder and the forms as MainForm joins them,
 ' against the server stand-in (TestSupport's account).
 Public Class MainWindowTests
     Private ReadOnly appDir As String

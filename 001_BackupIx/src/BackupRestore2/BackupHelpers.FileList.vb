@@ -1,5 +1,4 @@
 Imports StringHelpers
-Imports BackupIx.Application
 
 Namespace BackupRestore2
 Partial Module BackupHelpers

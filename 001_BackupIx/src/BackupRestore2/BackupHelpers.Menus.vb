@@ -5,7 +5,6 @@ Imports LibraryIx
 Imports System.Security.Cryptography
 Imports StringHelpers
 Imports BackupRestore
-Imports BackupIx.Application
 
 Namespace BackupRestore2
 Partial Module BackupHelpers

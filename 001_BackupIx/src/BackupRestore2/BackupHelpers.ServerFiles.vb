@@ -1,5 +1,4 @@
 Imports LibraryIx
-Imports BackupIx.Application
 Imports BackupRestore
 Imports StringHelpers
 
