@@ -562,7 +562,7 @@ Partial Class MainForm
     Friend WithEvents MainTabs As System.Windows.Forms.TabControl
     Friend WithEvents StatusTab As System.Windows.Forms.TabPage
     Friend WithEvents LogTab As System.Windows.Forms.TabPage
-    Friend WithEvents FolderBrowserDiaLog As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents ConnectionTab As System.Windows.Forms.TabPage
     Friend WithEvents DataGridViewLog As System.Windows.Forms.DataGridView
     Friend WithEvents Label16 As System.Windows.Forms.Label
@@ -627,8 +627,8 @@ Partial Class MainForm
     Friend WithEvents ShutdownCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents ChangePasswordButton As System.Windows.Forms.Button
-    Friend WithEvents SaveFileDiaLog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents OpenFileDiaLog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents StartTimePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents LastBackupFilesSentTextBox As System.Windows.Forms.TextBox

@@ -43,7 +43,7 @@ Partial Class RestoreForm
         Me.RestoreFormStatusStrip = New System.Windows.Forms.StatusStrip
         Me.RestoreFormToolStripStatusLabel = New System.Windows.Forms.ToolStripStatusLabel
         Me.RestoreFormProgressBar = New System.Windows.Forms.ToolStripProgressBar
-        Me.RestoreSaveFileDiaLog = New System.Windows.Forms.SaveFileDialog
+        Me.RestoreSaveFileDialog = New System.Windows.Forms.SaveFileDialog
         Me.DirContextMenuStrip.SuspendLayout()
         Me.FileContextMenuStrip.SuspendLayout()
         Me.VersionContextMenuStrip.SuspendLayout()
@@ -220,6 +220,6 @@ Partial Class RestoreForm
     Friend WithEvents RestoreFormStatusStrip As System.Windows.Forms.StatusStrip
     Friend WithEvents RestoreFormToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents RestoreFormProgressBar As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents RestoreSaveFileDiaLog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents RestoreSaveFileDialog As System.Windows.Forms.SaveFileDialog
 End Class
 End Namespace

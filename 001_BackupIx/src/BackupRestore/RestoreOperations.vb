@@ -195,34 +195,34 @@ Module RestoreOperations
     ''' </summary>
     Public Function ChooseRestoreTarget(ByRef selectedDirName As String, ByRef selectedFileName As String) As Boolean
         Try
-            RestoreForm.RestoreSaveFileDiaLog.Filter = StringDecoder.DecodeBase64Unicode("QQBsAGwAIABmAGkAbABlAHMAIAAoACoALgAqACkAfAAqAC4AKgA=")
-            RestoreForm.RestoreSaveFileDiaLog.FilterIndex = 1
-            RestoreForm.RestoreSaveFileDiaLog.RestoreDirectory = False
-            RestoreForm.RestoreSaveFileDiaLog.CreatePrompt = False
-            RestoreForm.RestoreSaveFileDiaLog.CheckFileExists = False
+            RestoreForm.RestoreSaveFileDialog.Filter = StringDecoder.DecodeBase64Unicode("QQBsAGwAIABmAGkAbABlAHMAIAAoACoALgAqACkAfAAqAC4AKgA=")
+            RestoreForm.RestoreSaveFileDialog.FilterIndex = 1
+            RestoreForm.RestoreSaveFileDialog.RestoreDirectory = False
+            RestoreForm.RestoreSaveFileDialog.CreatePrompt = False
+            RestoreForm.RestoreSaveFileDialog.CheckFileExists = False
             ' The dialog's own prompts are turned off because the loop below asks about existing
             ' files and missing folders itself.
-            RestoreForm.RestoreSaveFileDiaLog.OverwritePrompt = False
-            RestoreForm.RestoreSaveFileDiaLog.InitialDirectory = selectedDirName
-            RestoreForm.RestoreSaveFileDiaLog.FileName = selectedFileName
+            RestoreForm.RestoreSaveFileDialog.OverwritePrompt = False
+            RestoreForm.RestoreSaveFileDialog.InitialDirectory = selectedDirName
+            RestoreForm.RestoreSaveFileDialog.FileName = selectedFileName
             Dim errorMessage As Boolean = False
             Dim DRESULT As MsgBoxResult
             ' The loop ends only when errorMessage is True. That happens on cancel, when an
             ' existing file is confirmed, when a missing folder is created, or when the folder
             ' already exists. An empty result, or declining either prompt, shows the dialog again.
             Do
-                If RestoreForm.RestoreSaveFileDiaLog.ShowDialog() <> DialogResult.OK Then
+                If RestoreForm.RestoreSaveFileDialog.ShowDialog() <> DialogResult.OK Then
                     ' Cancel still returns True but leaves the name empty. RestoreFileVersion then
                     ' returns False because the file name is empty.
                     selectedFileName = ""
                     errorMessage = True
                 Else
-                    selectedFileName = Utilities.GetFileName(RestoreForm.RestoreSaveFileDiaLog.FileName)
-                    selectedDirName = Utilities.GetFilePath(RestoreForm.RestoreSaveFileDiaLog.FileName)
+                    selectedFileName = Utilities.GetFileName(RestoreForm.RestoreSaveFileDialog.FileName)
+                    selectedDirName = Utilities.GetFilePath(RestoreForm.RestoreSaveFileDialog.FileName)
                     If selectedFileName = "" Or selectedDirName = "" Then
                         MsgBox(StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4ALAAgAHYAbwB1AHMAIABuACcAYQB2AGUAegAgAHAAYQBzACAAaQBuAGQAaQBxAHUA6QAgAHUAbgAgAG4AbwBtACAAZABlACAAcgDpAHAAZQByAHQAbwBpAHIAZQAgAG8AdQAgAGQAZQAgAGYAaQBjAGgAaQBlAHIAIAB2AGEAbABpAGQAZQAuAA=="), MsgBoxStyle.Exclamation, StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4A"))
                         errorMessage = False
-                    ElseIf IO.File.Exists(RestoreForm.RestoreSaveFileDiaLog.FileName) Then
+                    ElseIf IO.File.Exists(RestoreForm.RestoreSaveFileDialog.FileName) Then
                         DRESULT = MsgBox(StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4AIABsAGUAIABmAGkAYwBoAGkAZQByACAAZQB4AGkAcwB0AGUAIABkAOkAagDgACwAIAB2AG8AdQBsAGUAegAtAHYAbwB1AHMAIABsACcA6QBjAHIAYQBzAGUAcgAgAD8A"), MsgBoxStyle.YesNo, StringDecoder.DecodeBase64Unicode("QQB0AHQAZQBuAHQAaQBvAG4A"))
                         If DRESULT = MsgBoxResult.Yes Then
                             errorMessage = True
